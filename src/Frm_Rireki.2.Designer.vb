@@ -1,0 +1,62 @@
+Partial Class Frm_Rireki
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TSMenuItemUpd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TSMenuItemDel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MSHFlexGrid1 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Public WithEvents Txt_daimei As System.Windows.Forms.TextBox
+    Public WithEvents lblCode As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents lblGrid As System.Windows.Forms.Label
+    Friend WithEvents MenuStrip As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CloseAsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PrintToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintPreviewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintSetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents PanelList As System.Windows.Forms.Panel
+    Friend WithEvents PanelTitle As System.Windows.Forms.Panel
+    Public WithEvents Label12 As System.Windows.Forms.Label
+    Public WithEvents LastB2 As System.Windows.Forms.Button
+    Public WithEvents PrevB2 As System.Windows.Forms.Button
+    Public WithEvents NextB2 As System.Windows.Forms.Button
+    Public WithEvents ComboK1 As System.Windows.Forms.ComboBox
+    Public WithEvents FirstB2 As System.Windows.Forms.Button
+    Public WithEvents Label10 As System.Windows.Forms.Label
+    Public WithEvents LastB1 As System.Windows.Forms.Button
+    Public WithEvents ComboS1 As System.Windows.Forms.ComboBox
+    Public WithEvents NextB1 As System.Windows.Forms.Button
+    Public WithEvents PrevB1 As System.Windows.Forms.Button
+    Public WithEvents Label11 As System.Windows.Forms.Label
+    Public WithEvents ComboB1 As System.Windows.Forms.ComboBox
+    Public WithEvents FirstB1 As System.Windows.Forms.Button
+    Friend WithEvents PanelData As System.Windows.Forms.Panel
+    Public WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents MemoBox As System.Windows.Forms.TextBox
+    Public WithEvents ComboK01 As System.Windows.Forms.ComboBox
+    Public WithEvents ComboKC1 As System.Windows.Forms.ComboBox
+    Public WithEvents Text3 As System.Windows.Forms.TextBox
+    Public WithEvents ComboB01 As System.Windows.Forms.ComboBox
+    Friend WithEvents lblLinkFile As System.Windows.Forms.Label
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents PicFileda As System.Windows.Forms.PictureBox
+    Public WithEvents lblState2 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents AVPanel As System.Windows.Forms.Panel
+
+End Class

@@ -1,0 +1,55 @@
+Partial Class Frm_Search
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MSHFlexGrid1 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Public WithEvents UpdFrame As System.Windows.Forms.GroupBox
+    Public WithEvents Txt_Key1 As System.Windows.Forms.TextBox
+    Public WithEvents CancelB As System.Windows.Forms.Button
+    Public WithEvents SearchB As System.Windows.Forms.Button
+    Public WithEvents UpdShape As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents lblGrid As System.Windows.Forms.Label
+    Public WithEvents ComboKMK As System.Windows.Forms.ComboBox
+    Public WithEvents ComboSISC As System.Windows.Forms.ComboBox
+    Public WithEvents ComboKMKC As System.Windows.Forms.ComboBox
+    Public WithEvents ComboSIS As System.Windows.Forms.ComboBox
+    Public WithEvents ComboKMSC As System.Windows.Forms.ComboBox
+    Public WithEvents ComboKMS As System.Windows.Forms.ComboBox
+    Public WithEvents ComboBMSC As System.Windows.Forms.ComboBox
+    Public WithEvents ComboBMS As System.Windows.Forms.ComboBox
+    Friend WithEvents CheckKMS As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBMS As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckSIS As System.Windows.Forms.CheckBox
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents DTPicker2 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DTPicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents CheckKMK As System.Windows.Forms.CheckBox
+    Public WithEvents ComboKMKD As System.Windows.Forms.ComboBox
+    Public WithEvents ComboOpt1 As System.Windows.Forms.ComboBox
+    Friend WithEvents lblJoken As System.Windows.Forms.Label
+    Public WithEvents ComboOpt2 As System.Windows.Forms.ComboBox
+    Public WithEvents Txt_Key2 As System.Windows.Forms.TextBox
+    Friend WithEvents mnuStrip As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents SelectMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuStrip As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CloseAsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PrintToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintPreviewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintSetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents PrintDocument1 As Global.System.Drawing.Printing.PrintDocument
+    Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Public WithEvents ComboSBS As System.Windows.Forms.ComboBox
+    Public WithEvents ComboSBSC As System.Windows.Forms.ComboBox
+End Class
