@@ -15,8 +15,8 @@ Partial Friend Class Frm_KAlloc
     Public WithEvents Lbl_klist As System.Windows.Forms.Label
 
     Private GridRow1 As Integer ''テキストボックスより
-    Private GridRow2() As Integer
-    Private GridRow3() As Integer
+    Private GridRow2(1) As Integer
+    Private GridRow3(1) As Integer
     '----------------------------------------------------------------------------
     ' モジュール名     : MsGrid_Title1
     ' 機能            : 帳票項目一覧タイトル設定(左グリッド)

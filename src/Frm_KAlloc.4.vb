@@ -15,7 +15,7 @@ Partial Friend Class Frm_KAlloc
     Dim AddFrameMode As Integer
     Dim GridSort As Short
     Dim MousePointx As Single, MousePointy As Single
-    Dim TopClick() As Single
+    Dim TopClick(2) As Single
     Dim DefaultLandscape As Boolean
 
     ''' <summary>

@@ -7,6 +7,11 @@ Imports JRO
 Partial Class Frm_Rireki
     Inherits System.Windows.Forms.Form
 
+    Private Const t_code As Integer = 1     'MSHFlexGrid1 の履歴コード列
+    Private Const r_kcode As Integer = 6    'MSHFlexGrid1 の機器コード列
+    Private Const t_link As Integer = 4     'MSHFlexGrid2 のリンク列
+    Private Const MAXROW As Integer = 1000  '履歴の最大行数（見出し行を含む）
+
     ''' <summary>
     ''' Saves the entry on screen by deleting any row with the same key and then inserting it again,
     ''' so an update replaces the whole row. updkubun 1 (update) and 3 (add) re-insert; any other

@@ -30,6 +30,7 @@ Partial Class Frm_Search
     Public WithEvents ComboKMKD As System.Windows.Forms.ComboBox
     Public WithEvents ComboOpt1 As System.Windows.Forms.ComboBox
     Friend WithEvents lblJoken As System.Windows.Forms.Label
+    Friend WithEvents lblGok As System.Windows.Forms.Label
     Public WithEvents ComboOpt2 As System.Windows.Forms.ComboBox
     Public WithEvents Txt_Key2 As System.Windows.Forms.TextBox
     Friend WithEvents mnuStrip As System.Windows.Forms.ContextMenuStrip

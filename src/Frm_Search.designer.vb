@@ -51,6 +51,7 @@ Partial Class Frm_Search
         Me.UpdShape = New System.Windows.Forms.Label
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.lblJoken = New System.Windows.Forms.Label
+        Me.lblGok = New System.Windows.Forms.Label
         Me.mnuStrip = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.SelectMenu = New System.Windows.Forms.ToolStripMenuItem
         Me.MenuStrip = New System.Windows.Forms.MenuStrip
@@ -665,6 +666,12 @@ Partial Class Frm_Search
         Me.lblJoken.TabIndex = 49
         Me.lblJoken.TextAlign = System.Drawing.ContentAlignment.BottomLeft
         '
+        'lblGok
+        '
+        Me.lblGok.AutoSize = True
+        Me.lblGok.Location = New System.Drawing.Point(13, 660)
+        Me.lblGok.Name = "lblGok"
+        '
         'mnuStrip
         '
         Me.mnuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SelectMenu})
@@ -816,6 +823,7 @@ Partial Class Frm_Search
         Me.BackColor = System.Drawing.Color.White
         Me.ClientSize = New System.Drawing.Size(1005, 990)
         Me.Controls.Add(Me.lblJoken)
+        Me.Controls.Add(Me.lblGok)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.Text1)

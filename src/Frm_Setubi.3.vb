@@ -3,6 +3,11 @@ Imports System.Data.OleDb
 Partial Friend Class Frm_Setubi
     Inherits System.Windows.Forms.Form
 
+    'Koumoku_Search の SelectNo
+    Private Enum EditMode
+        設備_2 = 2
+    End Enum
+
 
     '-------------------------------------------------------------
     'コンボに設備一覧記入

@@ -5,22 +5,26 @@ Module basWinAPI
 	
 	'=*=*=*=*=*=*=*= API =*=*=*=*=*=*=*=*=*=*=*=*
 	'ModuleのWinAPI宣言
-    <DllImport("USER32.DLL", EntryPoint:="SendMessage", CharSet:=CharSet.Auto)>
     Public Function SendMessage(ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+        Return WinApi.SendMessage(hWnd, wMsg, wParam, lParam)
     End Function
 
-	Declare Sub ReleaseCapture Lib "User32.dll" ()
+	Public Sub ReleaseCapture()
+	    WinApi.ReleaseCapture()
+	End Sub
 
-	Declare Function GetLastError Lib "KERNEL32.DLL" () As Integer 
+	Public Function GetLastError() As Integer
+	    Return WinApi.GetLastError()
+	End Function
 	'API関数 :INIファイル関係
-	<DllImport("KERNEL32.DLL", EntryPoint:="GetPrivateProfileString", CharSet:=CharSet.Auto)>
 	Public Function GetPrivateProfileString(ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As System.Text.StringBuilder, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+	    Return WinApi.GetPrivateProfileString(lpAppName, lpKeyName, lpDefault, lpReturnedString, nSize, lpFileName)
 	End Function
 	''' <summary>
 	''' No CharSet here, so strings are passed as ANSI, unlike the read declaration.
 	''' </summary>
-	<DllImport("KERNEL32.DLL", EntryPoint:="WritePrivateProfileString")>
 	Public Function WritePrivateProfileString(ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
+	    Return WinApi.WritePrivateProfileString(lpAppName, lpKeyName, lpString, lpFileName)
 	End Function
 	
 	''' <summary>
@@ -44,17 +48,17 @@ Module basWinAPI
 	Public Const SPI_SETFOREGROUNDLOCKTIMEOUT As Integer = &H2001
     'SetForceForegroundWindowは、指定されたウィンドウをアクティブにし、
     'フォーカスを持たせます。
-    <DllImport("user32.dll", EntryPoint:="GetForegroundWindow")>
     Public Function GetForegroundWindow() As IntPtr
+        Return WinApi.GetForegroundWindow()
     End Function
-    <DllImport("user32.dll", EntryPoint:="SetForegroundWindow")>
     Public Function SetForegroundWindow(ByVal hWnd As IntPtr) As IntPtr
+        Return WinApi.SetForegroundWindow(hWnd)
     End Function
     <DllImport("user32.dll", EntryPoint:="SetActiveWindow")>
     Public Function SetActiveWindow(ByVal hwnd As IntPtr) As IntPtr
     End Function
-    <DllImport("user32.dll", EntryPoint:="GetActiveWindow")>
     Public Function GetActiveWindow() As IntPtr
+        Return WinApi.GetActiveWindow()
     End Function
     <DllImport("user32.dll", EntryPoint:="BringWindowToTop")>
     Public Function BringWindowToTop(ByVal hwnd As IntPtr) As IntPtr
@@ -63,20 +67,20 @@ Module basWinAPI
     Public Function GetWindowText(ByVal hwnd As IntPtr, ByVal lpString As String, ByVal cch As Integer) As Integer
     End Function
     Declare Function GetClassName Lib "user32.dll" Alias "GetClassNameA" (ByVal hWnd As IntPtr, ByVal lpClassName As String, ByVal nMaxCount As Integer) As Integer
-    <DllImport("user32.dll", EntryPoint:="GetWindowThreadProcessId")>
     Public Function GetWindowThreadProcessId(ByVal hwnd As IntPtr, ByRef lpdwProcessId As Integer) As Integer
+        Return WinApi.GetWindowThreadProcessId(hwnd, lpdwProcessId)
     End Function
-    <DllImport("user32.dll", EntryPoint:="SystemParametersInfo")>
     Public Function SystemParametersInfo(ByVal uAction As Integer, ByVal uParam As Integer, ByVal lpvParam As Integer, ByVal fuWinIni As Integer) As Integer
+        Return WinApi.SystemParametersInfo(uAction, uParam, lpvParam, fuWinIni)
     End Function
     ''' <summary>
     ''' ByRef form of the same entry point, so the GET action can write the timeout into an Integer.
     ''' </summary>
-    <DllImport("user32.dll", EntryPoint:="SystemParametersInfo")>
     Private Function SystemParametersInfoGet(ByVal uAction As Integer, ByVal uParam As Integer, ByRef lpvParam As Integer, ByVal fuWinIni As Integer) As Integer
+        Return WinApi.SystemParametersInfo(uAction, uParam, lpvParam, fuWinIni)
     End Function
-    <DllImport("user32.dll", EntryPoint:="AttachThreadInput")>
     Public Function AttachThreadInput(ByVal idAttach As Integer, ByVal idAttachTo As Integer, ByVal fAttach As Boolean) As Boolean ' VB2010では戻り値が"Boolean"
+        Return WinApi.AttachThreadInput(idAttach, idAttachTo, fAttach)
     End Function
    
     'SetForceForegroundWindowは、指定されたウィンドウをアクティブにし、
