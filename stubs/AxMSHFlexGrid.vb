@@ -665,11 +665,17 @@ Namespace Global.AxMSHierarchicalFlexGridLib
 
         ' ---- layout ----
 
+        ' Row heights come from the font's size, not its line spacing, which for Mono's stand-in
+        ' fonts is taller than the Windows fonts the program's layout was made for.
         Private Sub MeasureFonts()
-            fontPx = Font.Height
-            fixedFontPx = FontFixed.Height
+            fontPx = LinePx(Font)
+            fixedFontPx = LinePx(FontFixed)
             boldFont = Nothing : boldFixedFont = Nothing
         End Sub
+
+        Private Shared Function LinePx(ByVal f As Font) As Integer
+            Return CInt(Math.Round(f.SizeInPoints * 96.0 / 72.0 * 1.2))
+        End Function
 
         Protected Overrides Sub OnFontChanged(ByVal e As EventArgs)
             MyBase.OnFontChanged(e)

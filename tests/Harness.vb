@@ -1,0 +1,129 @@
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' Runs program code on an STA thread with a message loop, answers the message boxes it shows
+''' (recording their texts), and makes ledgers from SBase.ori as 新規作成 does.
+''' </summary>
+Public Module Ui
+    Public ReadOnly Shown As New List(Of String)
+    Private ReadOnly answers As New Queue(Of DialogResult)
+    ''' <summary>Called with each other modal form that is open; returns True when it closed it.</summary>
+    Public OnDialog As Func(Of Form, Boolean)
+
+    Public Sub Sta(ByVal body As Action)
+        Dim err As Exception = Nothing
+        Shown.Clear()
+        answers.Clear()
+        OnDialog = Nothing
+        Dim t As New Thread(
+            Sub()
+                Dim timer As New System.Windows.Forms.Timer With {.Interval = 40}
+                AddHandler timer.Tick, AddressOf Tick
+                timer.Start()
+                Try
+                    body()
+                Catch ex As Exception
+                    err = ex
+                End Try
+                timer.Stop()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    f.Dispose()
+                Next
+            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If err IsNot Nothing Then Throw New Exception(err.ToString(), err)
+    End Sub
+
+    ''' <summary>Queues the answers given to the next message boxes; an unqueued box gets OK.</summary>
+    Public Sub Answer(ByVal ParamArray results As DialogResult())
+        For Each r As DialogResult In results
+            answers.Enqueue(r)
+        Next
+    End Sub
+
+    ''' <summary>Lets the message loop run for a while, so timers and posted events happen.</summary>
+    Public Sub Pump(Optional ByVal ms As Integer = 200)
+        Dim until As Date = Now.AddMilliseconds(ms)
+        Do While Now < until
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not f.Visible Then Continue For
+            If f.GetType().Name = "MessageBoxForm" Then
+                Shown.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                f.DialogResult = If(answers.Count > 0, answers.Dequeue(), DialogResult.OK)
+                Exit For
+            ElseIf f.Modal AndAlso OnDialog IsNot Nothing AndAlso OnDialog(f) Then
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>The last message box text shown, or Nothing.</summary>
+    Public Function LastShown() As String
+        Return If(Shown.Count = 0, Nothing, Shown(Shown.Count - 1))
+    End Function
+End Module
+
+''' <summary>Ledgers for the tests and the program started on one, the way a user starts it.</summary>
+Public Module Ledger
+    Public ReadOnly Property ExeDir As String
+        Get
+            Return Path.GetDirectoryName(GetType(FELedger.MDIFEL).Assembly.Location)
+        End Get
+    End Property
+
+    ''' <summary>A new empty ledger: a copy of SBase.ori in a folder of its own.</summary>
+    Public Function Make(Optional ByVal name As String = "test") As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "fel" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim file As String = Path.Combine(dir, name & ".edb")
+        IO.File.Copy(Path.Combine(ExeDir, "SBase.ori"), file)
+        Return file
+    End Function
+
+    ''' <summary>
+    ''' Shows the main window with the given ledger saved as the last one opened (counts as saved
+    ''' at its last close), as the next start of the program finds it. Runs on the Ui thread.
+    ''' </summary>
+    Public Function Start(ByVal ledgerFile As String) As FELedger.MDIFEL
+        FELedger.My.Settings.Reset()
+        FELedger.My.Settings.DBFile = ledgerFile
+        For Each p In {"SisRecCount", "SetRecCount", "KkiRecCount", "KmkRecCount", "StbRecCount", "SkbRecCount", "SskRecCount", "StbkmRecCount", "KkikmRecCount", "StbdtRecCount", "KkidtRecCount", "rkiDtRecCount"}
+            FELedger.My.Settings(p) = Count(ledgerFile, p)
+        Next
+        FELedger.basWinAPI.iniFileName = "FELset.ini"
+        Dim m As FELedger.MDIFEL = FELedger.My.MyProject.Forms.MDIFEL
+        m.Show()
+        Pump(300)
+        Return m
+    End Function
+
+    Private ReadOnly Tables As New Dictionary(Of String, String) From {
+        {"SisRecCount", "施設マスタ"}, {"SetRecCount", "設備マスタ"}, {"KkiRecCount", "機器マスタ"}, {"KmkRecCount", "項目マスタ"},
+        {"StbRecCount", "設備小分類"}, {"SkbRecCount", "機器小分類"}, {"SskRecCount", "設備機器連結"}, {"StbkmRecCount", "設備項目割当"},
+        {"KkikmRecCount", "機器項目割当"}, {"StbdtRecCount", "設備データ"}, {"KkidtRecCount", "機器データ"}, {"rkiDtRecCount", "履歴データ"}}
+
+    ''' <summary>Runs SQL on a ledger file directly (to look at what a job wrote, or to set one up).</summary>
+    Public Function Query(ByVal ledgerFile As String, ByVal sql As String) As DataTable
+        Using c As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & ledgerFile)
+            c.Open()
+            Dim t As New DataTable
+            Using a As New Mono.Data.Sqlite.SqliteDataAdapter(sql, c)
+                a.Fill(t)
+            End Using
+            Return t
+        End Using
+    End Function
+
+    Public Function Count(ByVal ledgerFile As String, ByVal setting As String) As Integer
+        Return CInt(Query(ledgerFile, "SELECT COUNT(*) FROM " & Tables(setting)).Rows(0)(0))
+    End Function
+End Module
