@@ -233,12 +233,8 @@ Namespace Global.AxMSHierarchicalFlexGridLib
             rowList.Add(New GridRow(2)) : rowList.Add(New GridRow(2))
             vsb.Visible = False : vsb.TabStop = False
             hsb.Visible = False : hsb.TabStop = False
-            AddHandler vsb.ValueChanged, Sub(s, e) If Not syncing Then SetTopRow(vsb.Value)
-            AddHandler hsb.ValueChanged, Sub(s, e)
-                                             If syncing Then Return
-                                             _leftCol = hsb.Value
-                                             Invalidate()
-                                         End Sub
+            AddHandler vsb.Scroll, AddressOf BarScroll
+            AddHandler hsb.Scroll, AddressOf BarScroll
             Controls.Add(vsb) : Controls.Add(hsb)
             MeasureFonts()
             layoutDirty = True
@@ -803,6 +799,19 @@ Namespace Global.AxMSHierarchicalFlexGridLib
             End If
             Invalidate()
             RaiseEvent Scroll(Me, EventArgs.Empty)
+        End Sub
+
+        ' Like the ActiveX grid's default (ScrollTrack off), the cells move when the thumb is
+        ' released, not while it is dragged.
+        Private Sub BarScroll(ByVal sender As Object, ByVal e As ScrollEventArgs)
+            If syncing OrElse e.Type = ScrollEventType.ThumbTrack Then Return
+            If sender Is vsb Then
+                SetTopRow(e.NewValue)
+                e.NewValue = _topRow
+            Else
+                _leftCol = Math.Max(FixedCols, Math.Min(e.NewValue, colList.Count - 1))
+                Invalidate()
+            End If
         End Sub
 
         Private Function VisibleRows(ByVal area As Rectangle) As List(Of Band)

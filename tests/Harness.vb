@@ -18,13 +18,15 @@ Public Module Ui
         OnDialog = Nothing
         Dim t As New Thread(
             Sub()
+                ' An exception in an event handler would only be printed by the message loop: fail with it.
+                AddHandler Application.ThreadException, Sub(o, ev) If err Is Nothing Then err = ev.Exception
                 Dim timer As New System.Windows.Forms.Timer With {.Interval = 40}
                 AddHandler timer.Tick, AddressOf Tick
                 timer.Start()
                 Try
                     body()
                 Catch ex As Exception
-                    err = ex
+                    If err Is Nothing Then err = ex
                 End Try
                 timer.Stop()
                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -65,6 +67,37 @@ Public Module Ui
             End If
         Next
     End Sub
+
+    ''' <summary>
+    ''' Answers the next file dialog (open or save) with the given path, as a user types it into
+    ''' the file name box; Nothing cancels it.
+    ''' </summary>
+    Public Sub PickFile(ByVal file As String)
+        OnDialog =
+            Function(f As Form) As Boolean
+                If f.GetType().FullName <> "System.Windows.Forms.CommonDialog+DialogForm" Then Return False
+                OnDialog = Nothing
+                If file Is Nothing Then
+                    f.DialogResult = DialogResult.Cancel
+                    Return True
+                End If
+                Dim all As List(Of Control) = Flatten(f)
+                Dim nameLabel As Control = all.First(Function(c) TypeOf c Is Label AndAlso c.Text = "File name:")
+                Dim box As Control = all.First(Function(c) TypeOf c Is ComboBox AndAlso Math.Abs(c.Top - nameLabel.Top) < 8)
+                box.Text = file
+                CType(all.First(Function(c) TypeOf c Is Button AndAlso (c.Text = "Open" OrElse c.Text = "Save")), Button).PerformClick()
+                Return True
+            End Function
+    End Sub
+
+    Public Function Flatten(ByVal c As Control) As List(Of Control)
+        Dim all As New List(Of Control)
+        For Each x As Control In c.Controls
+            all.Add(x)
+            all.AddRange(Flatten(x))
+        Next
+        Return all
+    End Function
 
     ''' <summary>The last message box text shown, or Nothing.</summary>
     Public Function LastShown() As String
