@@ -268,8 +268,11 @@ Partial Friend Class Frm_KAlloc
 	'	   ------------------------------------------------------------------------
 	Private Sub Combo1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo1.SelectedIndexChanged
 		' The two combos mirror each other. Assigning an index the combo already has does not
-		' raise SelectedIndexChanged again, so the two handlers do not loop.
-		Combo2.SelectedIndex = Combo1.SelectedIndex
+		' raise SelectedIndexChanged again, so the two handlers do not loop. The grids still hold
+		' Combo2's category, so Combo1 goes back to it while Combo2's handler offers to save them.
+		Dim idx As Integer = Combo1.SelectedIndex
+		If idx >= 0 And Combo2.SelectedIndex >= 0 And Combo2.SelectedIndex < Combo1.Items.Count Then Combo1.SelectedIndex = Combo2.SelectedIndex
+		Combo2.SelectedIndex = idx
 	End Sub
 	
 	' |★|	【 分類選択変更 & 項目名表示の更新 】

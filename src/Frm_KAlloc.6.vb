@@ -45,29 +45,28 @@ Partial Friend Class Frm_KAlloc
                         ' in the order the placeholders appear in the SQL (scode, kcode, eno).
                         ' Clearing first keeps each pass from adding a second set.
                         tCmd.Parameters.Add(New OleDb.OleDbParameter("@scode", OleDb.OleDbType.Char, 3))
-                        ' The sub-item code comes from each 設備小分類 row, but the item code and
-                        ' branch number come from the row selected in MSHFlexGrid2 (columns 2 and
-                        ' 3), not from MSHFlexGrid3.
+                        ' The sub-item code comes from each 設備小分類 row; the item code and
+                        ' branch number come from the row selected in MSHFlexGrid3 (columns 2 and 3).
                         tCmd.Parameters("@scode").Value = oDs.Rows(i).Item(0)
                         tCmd.Parameters.Add(New OleDb.OleDbParameter("@kcode", OleDb.OleDbType.Char, 3))
-                        tCmd.Parameters("@kcode").Value = MSHFlexGrid2.TextMatrix(MSHFlexGrid2.Row, 2)
+                        tCmd.Parameters("@kcode").Value = MSHFlexGrid3.TextMatrix(MSHFlexGrid3.Row, 2)
                         tCmd.Parameters.Add(New OleDb.OleDbParameter("@eno", OleDb.OleDbType.Integer))
                         ' CInt throws if column 3 is empty or not numeric. The Catch below reports
                         ' that as E511 and removes nothing.
-                        tCmd.Parameters("@eno").Value = CInt(MSHFlexGrid2.TextMatrix(MSHFlexGrid2.Row, 3))
+                        tCmd.Parameters("@eno").Value = CInt(MSHFlexGrid3.TextMatrix(MSHFlexGrid3.Row, 3))
                         oDa.SelectCommand = tCmd
                         ' oDs2 is never cleared between passes, so Fill keeps adding rows to it.
                         ' The count still means "first match found" only because the loop leaves
                         ' at the first hit.
                         oDa.Fill(oDs2)
                         If oDs2.Rows.Count > 0 Then
-                            Msg = "項目 [ " & MSHFlexGrid2.TextMatrix(MSHFlexGrid2.Row, 4) & "(" & MSHFlexGrid2.TextMatrix(MSHFlexGrid2.Row, 2) & "-" & MSHFlexGrid2.TextMatrix(MSHFlexGrid2.Row, 3) & ") ] は" & ControlChars.CrLf & _
+                            Msg = "項目 [ " & MSHFlexGrid3.TextMatrix(MSHFlexGrid3.Row, 4) & "(" & MSHFlexGrid3.TextMatrix(MSHFlexGrid3.Row, 2) & "-" & MSHFlexGrid3.TextMatrix(MSHFlexGrid3.Row, 3) & ") ] は" & ControlChars.CrLf & _
                                   "『台帳』 の" & ControlChars.CrLf & _
                                   myStep1 & " [ " & SisName_Kensaku(oDs2.Rows(0).Item(0)) & " ]　" & ControlChars.CrLf & _
                                   myStep2 & " [ " & oDs.Rows(i).Item(1) & " ]　" & ControlChars.CrLf & _
                                   "で使用されている為削除できません"
 
-                            MSHFlexGrid2.Visible = True
+                            MSHFlexGrid3.Visible = True
 
                             MessageBox.Show(Msg, "注意", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             ' Exit Try skips the row removal, but the scrollbar and count updates
@@ -99,18 +98,18 @@ Partial Friend Class Frm_KAlloc
                         tCmd.Parameters.Add(New OleDb.OleDbParameter("@scode", OleDb.OleDbType.Char, 3))
                         tCmd.Parameters("@scode").Value = oDs.Rows(i).Item(0)
                         tCmd.Parameters.Add(New OleDb.OleDbParameter("@kcode", OleDb.OleDbType.Char, 3))
-                        tCmd.Parameters("@kcode").Value = MSHFlexGrid2.TextMatrix(MSHFlexGrid2.Row, 2)
+                        tCmd.Parameters("@kcode").Value = MSHFlexGrid3.TextMatrix(MSHFlexGrid3.Row, 2)
                         tCmd.Parameters.Add(New OleDb.OleDbParameter("@eno", OleDb.OleDbType.Integer))
-                        tCmd.Parameters("@eno").Value = CInt(MSHFlexGrid2.TextMatrix(MSHFlexGrid2.Row, 3))
+                        tCmd.Parameters("@eno").Value = CInt(MSHFlexGrid3.TextMatrix(MSHFlexGrid3.Row, 3))
                         oDa.SelectCommand = tCmd
                         oDa.Fill(oDs2)
                         If oDs2.Rows.Count > 0 Then
-                            Msg = "項目 [ " & MSHFlexGrid2.TextMatrix(MSHFlexGrid2.Row, 4) & "(" & MSHFlexGrid2.TextMatrix(MSHFlexGrid2.Row, 2) & "-" & MSHFlexGrid2.TextMatrix(MSHFlexGrid2.Row, 3) & ") ] は" & ControlChars.CrLf & _
+                            Msg = "項目 [ " & MSHFlexGrid3.TextMatrix(MSHFlexGrid3.Row, 4) & "(" & MSHFlexGrid3.TextMatrix(MSHFlexGrid3.Row, 2) & "-" & MSHFlexGrid3.TextMatrix(MSHFlexGrid3.Row, 3) & ") ] は" & ControlChars.CrLf & _
                                   "『台帳』 の" & ControlChars.CrLf & _
                                    myStep1 & " [ " & SisName_Kensaku(oDs2.Rows(0).Item(0)) & " ]　" & ControlChars.CrLf & _
                                   myStep2 & " [ " & oDs.Rows(i).Item(1) & " ]　" & ControlChars.CrLf & _
                                   "で使用されている為削除できません"
-                            MSHFlexGrid2.Visible = True
+                            MSHFlexGrid3.Visible = True
                             MessageBox.Show(Msg, "注意", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             Exit Try
                         End If

@@ -281,9 +281,9 @@ Partial Friend Class Frm_KAlloc
 
         End If
         ' A loop that runs to the end leaves l at Rows, one past the last row, so l > Rows - 1
-        ' marks grid 2 as done. Storing it in PriCount keeps the grid 2 loop from running on later
-        ' pages, which then go straight to grid 3.
-        If l >= SassyGrid.Rows - 1 Then
+        ' marks grid 2 as done (as does an empty grid 2). Storing it in PriCount keeps the grid 2
+        ' loop from running on later pages, which then go straight to grid 3.
+        If l > SassyGrid.Rows - 1 Or SassyGrid.Rows < 2 Then
             If l > SassyGrid.Rows - 1 Then PriCount = l
         Else
             ' Grid 2 has filled this page, so frame the i rows drawn, including the header, and
@@ -345,8 +345,8 @@ Partial Friend Class Frm_KAlloc
 
         End If
         ' Resetting CurrentPage to 0 ends the run, so the next preview or print starts again at
-        ' the first rows.
-        If l >= SassyGrid.Rows - 1 Then
+        ' the first rows. A page break leaves l at the row still to print.
+        If l > SassyGrid.Rows - 1 Or SassyGrid.Rows < 2 Then
             e.HasMorePages = False
             CurrentPage = 0
         Else
@@ -413,7 +413,9 @@ Partial Friend Class Frm_KAlloc
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click
         If PrintDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' PrintPage starts from the current CurrentPage, which is 0 after any run that
-            ' finished.
+            ' finished. A preview leaves its own controller on the document (Mono), which would
+            ' print to the preview again instead of the printer.
+            PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

@@ -557,7 +557,7 @@ Partial Friend Class Frm_KFormat
 
                         MojiBuf2 = .Text
                         ' Data type codes run from 1 to 10, in the same order as the AddCombo1
-                        ' list after its blank first entry.
+                        ' list after its blank first entry. Blank or any other text is written as NULL.
                         Select Case MojiBuf2
                             Case "テキスト型"
                                 typ = 1
@@ -579,10 +579,12 @@ Partial Friend Class Frm_KFormat
                                 typ = 9
                             Case "分秒"
                                 typ = 10
+                            Case Else
+                                typ = 0
                         End Select
 
                         od.Parameters.Add(New OleDbParameter("@datatype", OleDbType.Integer))
-                        od.Parameters("@datatype").Value = typ
+                        od.Parameters("@datatype").Value = If(typ = 0, DBNull.Value, CObj(typ))
 
                         od.ExecuteNonQuery()
                     Next cd1
@@ -1527,8 +1529,9 @@ Partial Friend Class Frm_KFormat
         End With
 
         ' CurrentPage returns to 0 after the last page, so the next print or preview starts again
-        ' at item 1.
-        If cd2 >= MSHFlexGrid1.Rows - 1 Then
+        ' at item 1. A loop that ran to the end leaves cd2 at Rows; a page break leaves it at the
+        ' row still to print.
+        If cd2 > MSHFlexGrid1.Rows - 1 Or MSHFlexGrid1.Rows < 2 Then
             e.HasMorePages = False
             CurrentPage = 0
         Else
@@ -1581,6 +1584,11 @@ Partial Friend Class Frm_KFormat
     End Sub
 
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click
-        If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then PrintDocument1.Print()
+        If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            ' A preview leaves its own controller on the document (Mono), which would print to
+            ' the preview again instead of the printer.
+            PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
+            PrintDocument1.Print()
+        End If
     End Sub
 End Class

@@ -222,10 +222,11 @@ Partial Friend Class Frm_Masta0
     End Sub
 
     Private Sub Frm_Masta0_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        ' Frm_DataChanged checks ToolStripButton2 to decide whether a No answer reloads the grids,
-        ' so it has to run before the button is cleared below.
-        Frm_DataChanged()                                           '修正チェック
+        ' Frm_DataChanged reloads the grids on a No answer while ToolStripButton2 is checked, so
+        ' the button is cleared first: the grids of a closed window are gone (as when the toolbar
+        ' button closes it).
         MDIFEL.ToolStripButton2.Checked = False
+        Frm_DataChanged()                                           '修正チェック
         MDIFEL.ToolStripMenuItem2.Enabled = True
         ' Puts back the page orientation kept in DefaultLandscape.
         PrintDocument1.DefaultPageSettings.Landscape = DefaultLandscape           '2016/04/13

@@ -528,9 +528,11 @@ Partial Friend Class Frm_Masta0
                             ' added in the same order as the VALUES list: code, name, kana, check.
                             cmd.CommandText = "INSERT INTO 施設マスタ(コード, 名称, フリガナ,選択) VALUES(@code, @name, @kana, @check)"
                             ' Moving .Row and .Col below fires grid events. FlxSet tells those
-                            ' events to skip, as the field comment describes.
+                            ' events to skip, as the field comment describes. The selected row is
+                            ' put back afterwards, so the check box, Enter and Delete still act on
+                            ' the highlighted row.
                             FlxSet = True
-                            Dim Xm As Integer
+                            Dim Xm As Integer, wRow As Integer = .Row
                             For Xm = 1 To .Rows - 1
                                 ' 行選択
                                 .Row = Xm
@@ -555,6 +557,7 @@ Partial Friend Class Frm_Masta0
 
                                 cmd.ExecuteNonQuery()
                             Next Xm
+                            .Row = wRow
                             FlxSet = False
                         End If
                     End With
@@ -563,7 +566,7 @@ Partial Friend Class Frm_Masta0
                         If .Rows > 1 Then
                             cmd.CommandText = "INSERT INTO 設備マスタ(コード, 名称, フリガナ,選択) VALUES(@code, @name, @kana, @check)"
                             FlxSet = True
-                            Dim Xm As Integer
+                            Dim Xm As Integer, wRow As Integer = .Row
                             For Xm = 1 To .Rows - 1
                                 ' 行選択
                                 .Row = Xm
@@ -586,6 +589,7 @@ Partial Friend Class Frm_Masta0
 
                                 cmd.ExecuteNonQuery()
                             Next Xm
+                            .Row = wRow
                             FlxSet = False
                         End If
                         ' These two flags are set only when saving tab 1 or tab 2.
@@ -597,7 +601,7 @@ Partial Friend Class Frm_Masta0
                         If .Rows > 1 Then
                             cmd.CommandText = "INSERT INTO 機器マスタ(コード, 名称, フリガナ,選択) VALUES(@code, @name, @kana, @check)"
                             FlxSet = True
-                            Dim Xm As Integer
+                            Dim Xm As Integer, wRow As Integer = .Row
                             For Xm = 1 To .Rows - 1
                                 ' 行選択
                                 .Row = Xm
@@ -621,6 +625,7 @@ Partial Friend Class Frm_Masta0
 
                                 cmd.ExecuteNonQuery()
                             Next Xm
+                            .Row = wRow
                             FlxSet = False
                         End If
                         mst1_flg2 = 1
@@ -636,7 +641,8 @@ Partial Friend Class Frm_Masta0
 
         Catch ex As Exception
             ' Rebuilds the live table from its B copy, then reports failure with E208 and returns
-            ' False.
+            ' False. FlxSet, raised for the row loop, is lowered again.
+            FlxSet = False
             Select Case Index
                 Case 0
                     cmd = oConn.CreateCommand

@@ -84,15 +84,14 @@ Partial Friend Class Frm_Masta0
                             Handles SaveButton0.Click
         ' The grid and buttons are disabled while the question is open. After Yes, Save and Cancel
         ' stay disabled until the next edit; after No they come back. The grid is re-enabled
-        ' either way.
+        ' either way. A failed save (E208) keeps fChange, so leaving or closing asks again.
         MSHFlexGrid1.Enabled = False
         SaveButton0.Enabled = False
         CancellButton0.Enabled = False
         If MessageBox.Show("データを保存します。よろしいですか？", "確認", MessageBoxButtons.YesNo, _
                            MessageBoxIcon.Question, _
                            MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-            Hozon(0)
-            fChange(0) = False
+            If Hozon(0) Then fChange(0) = False
         Else
             SaveButton0.Enabled = True
             CancellButton0.Enabled = True
@@ -110,8 +109,7 @@ Partial Friend Class Frm_Masta0
         If MessageBox.Show("データを保存します。よろしいですか？", "確認", MessageBoxButtons.YesNo, _
                            MessageBoxIcon.Question, _
                            MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-            Hozon(1)
-            fChange(1) = False
+            If Hozon(1) Then fChange(1) = False
         Else
             SaveButton1.Enabled = True
             CancellButton1.Enabled = True
@@ -129,8 +127,7 @@ Partial Friend Class Frm_Masta0
         If MessageBox.Show("データを保存します。よろしいですか？", "確認", MessageBoxButtons.YesNo, _
                            MessageBoxIcon.Question, _
                            MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-            Hozon(2)
-            fChange(2) = False
+            If Hozon(2) Then fChange(2) = False
         Else
             SaveButton2.Enabled = True
             CancellButton2.Enabled = True

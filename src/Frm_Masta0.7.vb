@@ -275,6 +275,9 @@ Partial Friend Class Frm_Masta0
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click
         ' Printing starts only when the printer dialog is confirmed.
         If PrintDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            ' A preview leaves its own controller on the document (Mono), which would print to
+            ' the preview again instead of the printer.
+            PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

@@ -9,11 +9,13 @@ Partial Friend Class Frm_Masta1
     '更新時変数
 
     Private Sub Frm_Masta1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' The button is cleared first, so a No answer does not reload the grids of the closed
+        ' window (as when the toolbar button closes it).
+        MDIFEL.ToolStripButton3.Checked = False
         '変更されていれば保存確認
         Call Frm_DataChanged()
 
         'フォームを閉じる
-        MDIFEL.ToolStripButton3.Checked = False
         MDIFEL.ToolStripMenuItem3.Enabled = True
 
         'プリンターの設定を元に戻す
@@ -445,8 +447,8 @@ Exit_Function:
 
     End Function
     ''' <summary>
-    ''' Same return codes as Del_Check, but checks the equipment data table instead of the link
-    ''' table.
+    ''' Same return codes as Del_Check, but checks the ledger data (設備データ for set 0, 機器データ
+    ''' for set 1) instead of the link table.
     ''' </summary>
     Public Function Del_Check2() As Integer
         '削除時チェック
@@ -478,7 +480,7 @@ Exit_Function:
                     End If
 
                 Case 1  '機器（外の機器or履歴データに設備コードがあれば削除できない）
-                    cmd.CommandText = "SELECT COUNT(*) FROM 設備データ WHERE 機器コード = @keycode"
+                    cmd.CommandText = "SELECT COUNT(*) FROM 機器データ WHERE 機器コード = @keycode"
                     cmd.Parameters.Add(New Data.OleDb.OleDbParameter("@keycode", OleDb.OleDbType.Char, 3))
                     cmd.Parameters("@keycode").Value = MSHFlexGrid2.get_TextMatrix(MSHFlexGrid2.Row, 1)
                     wkRecordCount = cmd.ExecuteScalar

@@ -526,9 +526,10 @@ Partial Class Frm_Masta1
                             ' master code, check.
                             cmd.CommandText = "INSERT INTO 設備小分類(コード, 詳細名, 詳細フリガナ, 大分類コード, 選択) VALUES(@code, @name, @kana, @daicode, @check)"
                             FlxSet = True
+                            Dim wRow As Integer = .Row
                             For ct = 1 To .Rows - 1
                                 ' Reading cells through .Row, .Col and .Text moves the grid's
-                                ' current cell, so the last row is current after the loop. FlxSet
+                                ' current cell; the selected row is put back after the loop. FlxSet
                                 ' is held True while this runs.
                                 .Row = ct
                                 .Col = 1
@@ -550,6 +551,7 @@ Partial Class Frm_Masta1
                                 cmd.Parameters("@check").Value = .Text
                                 cmd.ExecuteNonQuery()
                             Next ct
+                            .Row = wRow
                             FlxSet = False
                         End If
                     End With
@@ -558,6 +560,7 @@ Partial Class Frm_Masta1
                         If .Rows > 1 Then
                             cmd.CommandText = "INSERT INTO 機器小分類(コード, 詳細名, 詳細フリガナ, 大分類コード, 選択) VALUES(@code, @name, @kana, @daicode, @check)"
                             FlxSet = True
+                            Dim wRow As Integer = .Row
                             For ct = 1 To .Rows - 1
                                 .Row = ct
                                 .Col = 1
@@ -577,6 +580,7 @@ Partial Class Frm_Masta1
                                 cmd.Parameters("@check").Value = .Text
                                 cmd.ExecuteNonQuery()
                             Next ct
+                            .Row = wRow
                             FlxSet = False
                         End If
                     End With
@@ -590,6 +594,8 @@ Partial Class Frm_Masta1
             Mid(intSaveInfo, 2, 1) = "1"
 
         Catch exp As Exception
+            ' FlxSet, raised for the row loop, is lowered again.
+            FlxSet = False
             'ファイル更新をロールバック
             Select Case Index
                 Case 0

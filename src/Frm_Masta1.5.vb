@@ -328,6 +328,9 @@ Partial Friend Class Frm_Masta1
 
         ' Printing starts only when the dialog is confirmed with OK.
         If PrintDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            ' A preview leaves its own controller on the document (Mono), which would print to
+            ' the preview again instead of the printer.
+            PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
             PrintDocument1.Print()
         End If
 

@@ -136,20 +136,12 @@ Partial Friend Class Frm_Masta1
         If MessageBox.Show("データを保存します。よろしいですか？", "確認", MessageBoxButtons.YesNo, _
                            MessageBoxIcon.Question, _
                            MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-            ' Hozon walks .Row through every row; the selected row is put back afterwards so the
-            ' check box, 変更 and 削除 still act on it.
-            Dim wRow As Integer = MSHFlexGrid1.Row
             ' A failed save (E315) keeps the change flag and the buttons, so it can be retried.
             If Hozon(0) Then
                 fChange(0) = False
             Else
-                ' Hozon leaves FlxSet raised when it fails part way.
-                FlxSet = False
                 SaveButton0.Enabled = True
                 CancellButton0.Enabled = True
-            End If
-            If wRow > 0 And wRow < MSHFlexGrid1.Rows Then
-                MSHFlexGrid1.Row = wRow
             End If
         Else
             SaveButton0.Enabled = True
@@ -169,16 +161,11 @@ Partial Friend Class Frm_Masta1
         If MessageBox.Show("データを保存します。よろしいですか？", "確認", MessageBoxButtons.YesNo, _
                            MessageBoxIcon.Question, _
                            MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-            Dim wRow As Integer = MSHFlexGrid2.Row
             If Hozon(1) Then
                 fChange(1) = False
             Else
-                FlxSet = False
                 SaveButton1.Enabled = True
                 CancellButton1.Enabled = True
-            End If
-            If wRow > 0 And wRow < MSHFlexGrid2.Rows Then
-                MSHFlexGrid2.Row = wRow
             End If
         Else
             SaveButton1.Enabled = True

@@ -8,7 +8,6 @@ Partial Class Frm_Rireki
     Inherits System.Windows.Forms.Form
 
     Private Const t_code As Integer = 1     'MSHFlexGrid1 の履歴コード列
-    Private Const r_kcode As Integer = 6    'MSHFlexGrid1 の機器コード列
     Private Const t_link As Integer = 4     'MSHFlexGrid2 のリンク列
     Private Const MAXROW As Integer = 1000  '履歴の最大行数（見出し行を含む）
 
@@ -46,9 +45,16 @@ Partial Class Frm_Rireki
             sqlcmd.CommandText = "INSERT INTO 履歴データB SELECT * FROM 履歴データ"
             sqlcmd.ExecuteNonQuery()
 
-            ' The key shape follows the selected grid row's r_kcode cell, not ComboK01. An empty
-            ' cell matches rows without 機器コード; otherwise 機器コード becomes part of the key.
-            If MSHFlexGrid1.TextMatrix(MSHFlexGrid1.Row, r_kcode) = Nothing Then
+            ' The entry is known by its 履歴コード alone, so the row it had before its 施設/設備/機器
+            ' changed goes as well.
+            sqlcmd3.CommandText = "DELETE * FROM 履歴データ WHERE 履歴コード=@rcode"
+            sqlcmd3.Parameters.Add(New OleDbParameter("@rcode", OleDbType.Char, 3))
+            sqlcmd3.Parameters("@rcode").Value = lblCode.Text
+            sqlcmd3.ExecuteNonQuery()
+
+            ' The key shape follows ComboK01, the 機器 the entry is saved with. An empty code
+            ' matches rows without 機器コード; otherwise 機器コード becomes part of the key.
+            If ComboK01.Text = Nothing Then
                 '機器コード空欄の場合
 
                 'セット
@@ -130,10 +136,10 @@ Partial Class Frm_Rireki
                     End If
                     '時間2
                     If TimePicker2.Checked = True Then
-                        sqlcmd4.Parameters.Add(New OleDbParameter("@time2", OleDbType.Char, 5))
+                        sqlcmd4.Parameters.Add(New OleDbParameter("@time2", OleDbType.Char, 20))
                         sqlcmd4.Parameters("@time2").Value = TimePicker2.Text
                     Else
-                        sqlcmd4.Parameters.Add(New OleDbParameter("@time2", OleDbType.Char, 5))
+                        sqlcmd4.Parameters.Add(New OleDbParameter("@time2", OleDbType.Char, 20))
                         sqlcmd4.Parameters("@time2").Value = ""
                     End If
                     'メモ
@@ -627,9 +633,8 @@ Partial Class Frm_Rireki
             .Col = 1
             .Text = lblCode.Text             'コード
             .Col = 2                          '発生日付
-            ' The grid shows dates as yyyy/MM/dd and times as HH:mm, while the database holds the
-            ' pickers' display text.
-            .Text = Format(DatePicker1.Value, "yyyy/MM/dd")
+            ' The grid holds the pickers' display text, as the database and Set_Form do.
+            .Text = DatePicker1.Text
             .Col = 3                          '題名
             .Text = Txt_daimei.Text           '仕様書等入力
             .Col = 4                          '施設
@@ -642,20 +647,20 @@ Partial Class Frm_Rireki
             .Text = ComboBC.Text
             .Col = 8                          '日付2
             If DatePicker2.Checked = True Then
-                .Text = Format(DatePicker2.Value, "yyyy/MM/dd")
+                .Text = DatePicker2.Text
             Else
                 .Text = ""
             End If
 
             .Col = 9                          '時間1
             If TimePicker1.Checked = True Then
-                .Text = Format(TimePicker1.Value, "HH:mm")
+                .Text = TimePicker1.Text
             Else
                 .Text = ""
             End If
             .Col = 10                         '時間2
             If TimePicker2.Checked = True Then
-                .Text = Format(TimePicker2.Value, "HH:mm")
+                .Text = TimePicker2.Text
             Else
                 .Text = ""
             End If

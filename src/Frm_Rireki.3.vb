@@ -268,7 +268,7 @@ Partial Friend Class Frm_Rireki
                 If Me.MSHFlexGrid1.TextMatrix(Me.MSHFlexGrid1.Row, 2) = vbNullString Then
                     ' An empty date shows today but stays unchecked, so Grid_Update writes it back
                     ' as empty rather than as today's date.
-                    Me.DatePicker1.Text = String.Format(Today, "yyyy 年 MM 月 dd 日")
+                    Me.DatePicker1.Text = Format(Today, "yyyy 年 MM 月 dd 日")
                     Me.DatePicker1.Checked = False
                 Else
                     Me.DatePicker1.Text = Me.MSHFlexGrid1.TextMatrix(Me.MSHFlexGrid1.Row, 2)
@@ -276,21 +276,21 @@ Partial Friend Class Frm_Rireki
                 End If
                 Me.DateLabel.Text = Me.DatePicker1.Text
                 If Me.MSHFlexGrid1.TextMatrix(Me.MSHFlexGrid1.Row, 8) = vbNullString Then
-                    Me.DatePicker2.Text = String.Format(Today, "yyyy 年 MM 月 dd 日")
+                    Me.DatePicker2.Text = Format(Today, "yyyy 年 MM 月 dd 日")
                     Me.DatePicker2.Checked = False
                 Else
                     Me.DatePicker2.Text = Me.MSHFlexGrid1.TextMatrix(Me.MSHFlexGrid1.Row, 8)
                     Me.DatePicker2.Checked = True
                 End If
                 If Me.MSHFlexGrid1.TextMatrix(Me.MSHFlexGrid1.Row, 9) = vbNullString Then
-                    Me.TimePicker1.Text = String.Format(Now, "HH 時 mm 分")
+                    Me.TimePicker1.Text = Format(Now, "HH 時 mm 分")
                     Me.TimePicker1.Checked = False
                 Else
                     Me.TimePicker1.Text = Me.MSHFlexGrid1.TextMatrix(Me.MSHFlexGrid1.Row, 9)
                     Me.TimePicker1.Checked = True
                 End If
                 If Me.MSHFlexGrid1.TextMatrix(Me.MSHFlexGrid1.Row, 10) = vbNullString Then
-                    Me.TimePicker2.Text = String.Format(Now, "HH 時 mm 分")
+                    Me.TimePicker2.Text = Format(Now, "HH 時 mm 分")
                     Me.TimePicker2.Checked = False
                 Else
                     Me.TimePicker2.Text = Me.MSHFlexGrid1.TextMatrix(Me.MSHFlexGrid1.Row, 10)
@@ -398,10 +398,9 @@ Partial Friend Class Frm_Rireki
         LinkLabel1.Text = vbNullString
         Me.lblLinkFile.Text = vbNullString
 
-        ' This handler only changes grid cells and labels for the selected file row. Column 5 is
-        ' emptied and column 8 is set to "1".
-        Me.MSHFlexGrid2.TextMatrix(Me.MSHFlexGrid2.Row, 5) = vbNullString
-        Me.MSHFlexGrid2.TextMatrix(Me.MSHFlexGrid2.Row, 8) = "1"
+        ' This handler only changes grid cells and labels for the selected file row. Column 4,
+        ' the link saved with the entry, is emptied.
+        Me.MSHFlexGrid2.TextMatrix(Me.MSHFlexGrid2.Row, 4) = vbNullString
         Call Pic_Clear()
         Me.MSHFlexGrid2.CellPicture = Nothing
         Me.MSHFlexGrid2.CellPicture = Me.Picture4.Image

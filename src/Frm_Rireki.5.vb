@@ -272,13 +272,13 @@ okJump:
                     DtsPrnt = Me.ComboS1.Text
                     rectF_6.Y = CSng(((front - 1) * 6) + HeightFrt2 + lFlg)
                     e.Graphics.DrawString(DtsPrnt, f2, Brushes.Black, rectF_6, sfText)  's
-                    Me.ComboBC1.Text = .TextMatrix(YY, 5)
-                    Me.ComboB1.SelectedIndex = Me.ComboBC1.SelectedIndex
+                    Me.ComboB01.Text = .TextMatrix(YY, 5)
+                    Me.ComboB1.SelectedIndex = Me.ComboB01.SelectedIndex
                     DtsPrnt = Me.ComboB1.Text
                     rectF_7.Y = CSng(((front - 1) * 6) + HeightFrt2 + lFlg)
                     e.Graphics.DrawString(DtsPrnt, f2, Brushes.Black, rectF_7, sfText)  'B
-                    Me.ComboKC1.Text = .TextMatrix(YY, 6)
-                    Me.ComboK1.SelectedIndex = Me.ComboKC1.SelectedIndex
+                    Me.ComboK01.Text = .TextMatrix(YY, 6)
+                    Me.ComboK1.SelectedIndex = Me.ComboK01.SelectedIndex
                     DtsPrnt = Me.ComboK1.Text
                     rectF_8.Y = CSng(((front - 1) * 6) + HeightFrt2 + lFlg)
                     e.Graphics.DrawString(DtsPrnt, f2, Brushes.Black, rectF_8, sfText)  'K
@@ -301,7 +301,7 @@ okJump:
                 Me.ComboBS.Text = S_KBN
             End If
             '終了判定処理
-            If YY >= .Rows - 1 Then
+            If .Rows <= 1 Or YY > .Rows - 1 Then
                 e.HasMorePages = False
                 CurrentPage = 0
             Else

@@ -153,12 +153,12 @@ Partial Friend Class Frm_Setubi
         If CancelB.Enabled = True Then  '台帳登録がされていない
             myScript = "台帳は変更されています。保存しますか？"
             If MessageBox.Show(myScript, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
-                ' The info button text shows which ledger is being edited: infotxt1 saves with
-                ' DataMode 0, otherwise DataMode 1.
+                ' The info button text shows which ledger is being edited: Change_Info sets infotxt1
+                ' for DataMode 1, so infotxt1 saves with DataMode 1, otherwise DataMode 0.
                 If Me.InfoButton.Text = infotxt1 Then
-                    DataMode = 0
-                Else
                     DataMode = 1
+                Else
+                    DataMode = 0
                 End If
 
                 If Data_Check() = False Then  'データチェック

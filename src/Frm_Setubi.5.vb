@@ -97,7 +97,7 @@ Partial Friend Class Frm_Setubi
 
     Private Sub Frm_Setubi_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         MDIFEL.ToolStripButton7.Checked = False
-        MDIFEL.ToolStripMenuItem7.Enabled = False
+        MDIFEL.ToolStripMenuItem7.Enabled = True
         MDIFEL.ToolStripButton1.Enabled = False
         ' Puts back the page orientation saved in DefaultLandscape.
         PrintDocument1.DefaultPageSettings.Landscape = DefaultLandscape
@@ -448,13 +448,13 @@ Partial Friend Class Frm_Setubi
                     MSHFlexGrid1.set_TextMatrix(MSHFlexGrid1.Row, 5, DTPicker1.Value.ToString("MM 月 dd 日"))
                     labelBoxs(MSHFlexGrid1.Row - MSHFlexGrid1.TopRow + 1).Text = MSHFlexGrid1.get_TextMatrix(MSHFlexGrid1.Row, 5)
                 Case 8 'DTPicker時分秒
-                    MSHFlexGrid1.set_TextMatrix(MSHFlexGrid1.Row, 5, DTPicker1.Value.ToString("HH 時 mm 分 ss秒"))
+                    MSHFlexGrid1.set_TextMatrix(MSHFlexGrid1.Row, 5, DTPicker1.Value.ToString("HH 時 mm 分 ss 秒"))
                     labelBoxs(MSHFlexGrid1.Row - MSHFlexGrid1.TopRow + 1).Text = MSHFlexGrid1.get_TextMatrix(MSHFlexGrid1.Row, 5)
                 Case 9  'DTPicker時分
                     MSHFlexGrid1.set_TextMatrix(MSHFlexGrid1.Row, 5, DTPicker1.Value.ToString("HH 時 mm 分"))
                     labelBoxs(MSHFlexGrid1.Row - MSHFlexGrid1.TopRow + 1).Text = MSHFlexGrid1.get_TextMatrix(MSHFlexGrid1.Row, 5)
                 Case 10 'DTPicker分秒
-                    MSHFlexGrid1.set_TextMatrix(MSHFlexGrid1.Row, 5, DTPicker1.Value.ToString("mm 分 ss秒"))
+                    MSHFlexGrid1.set_TextMatrix(MSHFlexGrid1.Row, 5, DTPicker1.Value.ToString("mm 分 ss 秒"))
                     labelBoxs(MSHFlexGrid1.Row - MSHFlexGrid1.TopRow + 1).Text = MSHFlexGrid1.get_TextMatrix(MSHFlexGrid1.Row, 5)
             End Select
             Changeflg = True

@@ -495,9 +495,8 @@ Partial Friend Class Frm_Setubi
         Dim i As Integer
 
         rtnB = True             '正常終了を仮定
-        ' Only rows 1 to Row - 1 are checked; the current row and the rows below it are never
-        ' looked at.
-        For i = 1 To MSHFlexGrid1.Row - 1           'グリッドの表示されていない部分はチェックしない
+        ' Every data row is checked, whichever row is current.
+        For i = 1 To MSHFlexGrid1.Rows - 1
             filData = MSHFlexGrid1.TextMatrix(i, 5)
             ' The kind here comes from column 7, with "1" for text and "2" for numbers, not from
             ' the column 10 codes used for the labels.
@@ -571,7 +570,8 @@ Data_CheckError:
         End If
     End Sub
 
-    Private Sub DTPicker1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DTPicker1.TextChanged
+    ' ValueChanged too: a picker that raises no TextChanged when its value changes still marks the edit.
+    Private Sub DTPicker1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DTPicker1.TextChanged, DTPicker1.ValueChanged
         If DTPicker1.Checked = True Then
             DTPVali = True
         End If

@@ -248,7 +248,7 @@ Partial Friend Class Frm_Setubi
         e.Graphics.DrawString(prntStr, fnt2, Brushes.Black, rc5, formt)
 
         'next page exist?
-        If (j >= (MSHFlexGrid1.Rows - 1)) Then
+        If (j > (MSHFlexGrid1.Rows - 1)) Or (MSHFlexGrid1.Rows <= 1) Then
             e.HasMorePages = False 'false if you don't
             ' Returning CurrentPage to 0 after the last page makes the next print run start from
             ' the first grid row again, since the print menu does not reset it.
@@ -435,10 +435,10 @@ Partial Friend Class Frm_Setubi
                     .Nodes.Add(sisName, sisName, 0)
                     R_Cnt = R_Cnt + 1
                 End With
-                ' With no equipment the whole build stops after the first facility node, since
-                ' Exit Try leaves every loop.
+                ' With no equipment this facility gets no equipment nodes, and the build goes on
+                ' with the next facility.
                 If stbRs.Rows.Count = 0 Then
-                    Exit Try
+                    Continue For
                 Else
                     wsrsRs = New DataTable
                     ' A failed query has already shown its own message. Returning False ends the
@@ -456,10 +456,10 @@ Partial Friend Class Frm_Setubi
                                     .Nodes.Find(sisName, True)(0).Nodes.Add(sisName & "\" & stbName, stbName, 2)
                                 End With
 
-                                ' With no devices the loop ends after the first equipment node, so
-                                ' each facility shows at most one equipment entry.
+                                ' With no devices this equipment gets no device nodes, and the loop
+                                ' goes on with the next equipment.
                                 If skbRs.Rows.Count = 0 Then
-                                    Exit For
+                                    Continue For
                                 End If
 
                                 wkrsRs = New DataTable

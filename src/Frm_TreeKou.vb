@@ -142,7 +142,7 @@ Friend Class Frm_TreeKou
                     j = j + 1
                 End With
                 'ノードをtreeviewに設定（設備）
-                If StbRs.Rows.Count = 0 Then Exit For
+                If StbRs.Rows.Count = 0 Then Continue For
                 ' Fill appends to the table it is given, so a new table is made per site, and per
                 ' equipment below, to keep out rows from earlier iterations.
                 sisRs2 = New DataTable
@@ -159,7 +159,7 @@ Friend Class Frm_TreeKou
                                 .Nodes.Find(sisName, True)(0).Nodes.Add(sisName & "\" & stbName, stbName, 2)
                             End With
                             'ノードをtreeviewに設定（機器）
-                            If SkbRs.Rows.Count = 0 Then Exit For
+                            If SkbRs.Rows.Count = 0 Then Continue For
                             SkbRs2 = New DataTable
                             If WkrsRec_set(sisCode, Gcode, SkbRs2) = False Then Exit Try
                             If SkbRs2.Rows.Count > 0 Then

@@ -1138,10 +1138,9 @@ ERR_MIDDLE_CH:
             Exit Sub
         End If
 
-        cDBpath = DBfile
-
         DBMsg = "新しい台帳[" & DBName & "]を作成しました。" & vbCrLf & "現在の台帳を変更しますか？"
         If MessageBox.Show(DBMsg, "新規作成", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+            cDBpath = DBfile
             '開く前のログを書き込み
 
             If Not DB_Set() Then
@@ -1189,14 +1188,13 @@ ERR_MIDDLE_CH:
             Exit Sub
         End If
 
-        cDBpath = DBfile
-
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor     'カーソル　ワ－クに変更
 
         'この選択でよいかの確認を求める
         DBMsg = "現在の台帳を選択した台帳[" & DBName & "]" & vbCrLf & "に変更しますか？"
 
         If MessageBox.Show(DBMsg, "台帳選択", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+            cDBpath = DBfile
             '開く前のログを書き込み
 
             Call DB_Set()
@@ -1288,7 +1286,7 @@ ERR_MIDDLE_CH:
         ' checks of Frm_Menu are not run here.
         DB_Set = False
 
-        If oConn.State = ConnectionState.Open Then '開いている
+        If oConn IsNot Nothing AndAlso oConn.State = ConnectionState.Open Then '開いている
             Try
                 oConn.Close()           '閉じる
             Catch ex

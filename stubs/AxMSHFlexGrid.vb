@@ -220,7 +220,9 @@ Namespace Global.AxMSHierarchicalFlexGridLib
         Public Sub New()
             SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or
                      ControlStyles.ResizeRedraw Or ControlStyles.Selectable, True)
-            BackColor = SystemColors.Window
+            ' The grids' own colours lived in their OcxState, which is not here; MSHFlexGrid_Hanten
+            ' puts an un-highlighted row back (塗り色を元に戻す) to &H80FFFF, so that is the background.
+            BackColor = ColorTranslator.FromOle(&H80FFFF)
             ForeColor = SystemColors.WindowText
             TextMatrix = New FlexGridTextMatrix(Me)
             ColWidth = New FlexGridIndexer(Of Integer)(AddressOf get_ColWidth, AddressOf set_ColWidth)
@@ -666,6 +668,8 @@ Namespace Global.AxMSHierarchicalFlexGridLib
         Private Sub MeasureFonts()
             fontPx = LinePx(Font)
             fixedFontPx = LinePx(FontFixed)
+            If boldFont IsNot Nothing Then boldFont.Dispose()
+            If boldFixedFont IsNot Nothing Then boldFixedFont.Dispose()
             boldFont = Nothing : boldFixedFont = Nothing
         End Sub
 

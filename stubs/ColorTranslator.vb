@@ -1,5 +1,6 @@
 ' Stand-in for System.Drawing.ColorTranslator.FromOle/ToOle: Mono's ignore the OLE system
-' colours (&H800000xx), which the grids use for their highlight. Only these two members are called.
+' colours (&H800000xx), which the grids use for their highlight, and return unnamed colours where
+' .NET returns the named one. Only these two members are called.
 Namespace Global.System.Drawing
     Public NotInheritable Class ColorTranslator
         ' Windows COLOR_* indexes 0 to 30, the low byte of an OLE system colour.
@@ -17,7 +18,12 @@ Namespace Global.System.Drawing
             If (oleColor And &HFF000000) = &H80000000 AndAlso (oleColor And &HFF) < SysColors.Length Then
                 Return Color.FromKnownColor(SysColors(oleColor And &HFF))
             End If
-            Return Color.FromArgb(oleColor And &HFF, (oleColor >> 8) And &HFF, (oleColor >> 16) And &HFF)
+            ' Like .NET, a value that a named colour has comes back as that named colour.
+            Dim c As Color = Color.FromArgb(oleColor And &HFF, (oleColor >> 8) And &HFF, (oleColor >> 16) And &HFF)
+            For k As KnownColor = KnownColor.Transparent To KnownColor.YellowGreen
+                If Color.FromKnownColor(k).ToArgb() = c.ToArgb() Then Return Color.FromKnownColor(k)
+            Next
+            Return c
         End Function
 
         Public Shared Function ToOle(ByVal c As Color) As Integer

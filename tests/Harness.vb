@@ -85,7 +85,9 @@ Public Module Ui
                 Dim nameLabel As Control = all.First(Function(c) TypeOf c Is Label AndAlso c.Text = "File name:")
                 Dim box As Control = all.First(Function(c) TypeOf c Is ComboBox AndAlso Math.Abs(c.Top - nameLabel.Top) < 8)
                 box.Text = file
-                CType(all.First(Function(c) TypeOf c Is Button AndAlso (c.Text = "Open" OrElse c.Text = "Save")), Button).PerformClick()
+                ' Clicked after this tick, so a box the click shows (overwrite?) is answered too.
+                Dim ok As Button = CType(all.First(Function(c) TypeOf c Is Button AndAlso (c.Text = "Open" OrElse c.Text = "Save")), Button)
+                f.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
                 Return True
             End Function
     End Sub
