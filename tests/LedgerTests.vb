@@ -79,16 +79,16 @@ Public Class LedgerTests
 
     ''' <summary>Clicks (or double-clicks) a grid cell with the mouse, through the grid's own mouse handling.</summary>
     Private Shared Sub ClickCell(ByVal g As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid, ByVal row As Integer, ByVal col As Integer,
-                                 Optional ByVal twice As Boolean = False, Optional ByVal button As MouseButtons = MouseButtons.Left)
+                                 Optional ByVal twice As Boolean = False)
         For y As Integer = 1 To g.ClientSize.Height - 1 Step 2
             For x As Integer = 1 To g.ClientSize.Width - 20 Step 4
                 Invoke(g, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
                 If g.MouseRow = row AndAlso g.MouseCol = col Then
-                    Invoke(g, "OnMouseDown", New MouseEventArgs(button, 1, x, y, 0))
-                    Invoke(g, "OnMouseUp", New MouseEventArgs(button, 1, x, y, 0))
+                    Invoke(g, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+                    Invoke(g, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
                     If twice Then
-                        Invoke(g, "OnMouseDown", New MouseEventArgs(button, 2, x, y, 0))
-                        Invoke(g, "OnMouseUp", New MouseEventArgs(button, 2, x, y, 0))
+                        Invoke(g, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 2, x, y, 0))
+                        Invoke(g, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 2, x, y, 0))
                     End If
                     Ui.Pump(100)
                     Return
@@ -472,7 +472,7 @@ Public Class LedgerTests
                 f.Text1.Text = "P-1"
                 Press(f.Text1, Keys.Enter)
                 f.TreeView1.SelectedNode = Node(f.TreeView1, "本館\空調機B")
-                Ui.Answer(DialogResult.Yes, DialogResult.Yes)
+                Ui.Answer(DialogResult.Yes)
                 f.SelectMenu.PerformClick()
                 Ui.Pump(1500)
                 Assert.Equal("P-1", Cell(file, "SELECT データ1 FROM 機器データ"))
@@ -486,6 +486,39 @@ Public Class LedgerTests
                 Ui.Pump(300)
             End Sub)
         Assert.Equal("AC-B", Cell(file, "SELECT データ1 FROM 設備データ WHERE 設備コード='002'"))
+    End Sub
+
+    ''' <summary>
+    ''' When the save prompt of a move is refused by the check, the 機器 ledger stays a 機器 ledger:
+    ''' the corrected value is saved into 機器データ.
+    ''' </summary>
+    <Fact>
+    Public Sub LedgerKeepsTheMachineLedgerAfterARefusedPrompt()
+        Dim file As String = MakeLedger()
+        Insert(file, "機器項目割当", {"001", "002", 1, "00100201", "能力", 2, 3, 1})
+        Ui.Sta(
+            Sub()
+                Dim m As MDIFEL = Ledger.Start(file)
+                Ui.Pump(1500)
+                Dim f As Frm_Setubi = Setubi(m)
+                f.InfoButton.PerformClick()
+                ClickCell(f.MSHFlexGrid1, 2, 5)
+                f.Text1.Text = "abc"
+                Press(f.Text1, Keys.Enter)
+                ' 「選択」 asks twice (the 施設 list is read again, then the form is set up); the check refuses both.
+                f.TreeView1.SelectedNode = Node(f.TreeView1, "本館\空調機A\ポンプA")
+                Ui.Answer(DialogResult.Yes, DialogResult.OK, DialogResult.Yes, DialogResult.OK)
+                f.SelectMenu.PerformClick()
+                Ui.Pump(1500)
+                Assert.Equal(2, Ui.Shown.Where(Function(x) x = "数値を入力してください。(E710)").Count())
+                ClickCell(f.MSHFlexGrid1, 2, 5)
+                f.Text1.Text = "5"
+                Press(f.Text1, Keys.Enter)
+                Ui.Answer(DialogResult.Yes)
+                f.UpdateB.PerformClick()
+            End Sub)
+        Assert.Equal(5.0, Cell(file, "SELECT データ2 FROM 機器データ WHERE 項目コード='002'"))
+        Assert.Equal(0L, Cell(file, "SELECT COUNT(*) FROM 設備データ WHERE 項目コード='002'"))
     End Sub
 
     ''' <summary>
