@@ -170,7 +170,7 @@ Friend Class Frm_Break
         Me.ResumeLayout(False)
     End Sub
     ''' <summary>
-    ''' Rebuilds the grid from BrkRs, which is filled only in Load. Rows with a repeated code are
+    ''' Rebuilds the grid from BrkRs, which Load fills and each save refills. Rows with a repeated code are
     ''' skipped, and since the query orders by code, repeats are adjacent.
     ''' </summary>
     Private Sub Set_Form()
@@ -320,6 +320,14 @@ Friend Class Frm_Break
                 Next ii
 
             End If
+
+            ' BrkRs follows what was written, so a later ｷｬﾝｾﾙ brings back the saved list.
+            BrkRs.Clear()
+            cmd.Parameters.Clear()
+            cmd.CommandText = "SELECT * FROM 故障種別 ORDER BY 故障種別.種別コード"
+            Dim Adapter As New System.Data.OleDb.OleDbDataAdapter
+            Adapter.SelectCommand = cmd
+            Adapter.Fill(BrkRs)
         Catch ex As Exception
             ' The restore empties the live table and copies the backup back, so a partly written
             ' grid never stays in the database.
@@ -421,8 +429,6 @@ Friend Class Frm_Break
         End If
 
         BrkRs.Dispose()
-        MDIFEL.ToolStripButton4.Checked = False
-        MDIFEL.ToolStripMenuItem4.Enabled = True
 
     End Sub
     Private Sub SaveButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click

@@ -351,10 +351,10 @@ Partial Class Frm_Rireki
         With MSHFlexGrid1
             .Visible = False
             .Col = t_code
-            ' Re-sorts the list by code in descending order before saving. GridSort records which
-            ' sort is in effect.
+            ' Re-sorts the list by code in ascending order, the order it is loaded in, before
+            ' saving. GridSort 2 makes the next header sort descending.
             If .TopRow > 0 Then
-                .Sort = flexSortStringDescending
+                .Sort = flexSortStringNoCaseAscending
                 GridSort = 2
             End If
             .Visible = True

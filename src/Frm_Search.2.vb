@@ -487,7 +487,7 @@ Partial Friend Class Frm_Search
                 .TopRow = 1
             End If
             If .TopRow > 0 Then
-                .Sort = MSHierarchicalFlexGridLib.SortSettings.flexSortStringAscending
+                .Sort = MSHierarchicalFlexGridLib.SortSettings.flexSortNumericAscending
             End If
             .Visible = True
             '

@@ -335,9 +335,8 @@ DISP_END:
                         Case 1 To 4
                             KeyData1 = ComboOpt1.Text & "'" & KeyData1 & "'"
                             If DTPicker2.Checked Then
-                                KeyData2 = DTPicker2.Text
                                 If ComboOpt2.SelectedIndex >= 1 And ComboOpt2.SelectedIndex <= 4 Then
-                                    KeyData2 = ComboOpt2.Text & "'" & KeyData2 & "'"
+                                    KeyData2 = ComboOpt2.Text & "'" & DTPicker2.Text & "'"
                                 End If
                             End If
                         Case 5

@@ -101,6 +101,52 @@ Public Module Ui
         Return all
     End Function
 
+    ''' <summary>Answers the print, page setup and preview dialogs with OK (the preview is closed
+    ''' once it has been shown a while); records the dialogs' types.</summary>
+    Public Sub OkDialogs(ByVal seen As List(Of String))
+        Dim shownAt As New Dictionary(Of Form, Date)
+        OnDialog =
+            Function(f As Form) As Boolean
+                If Not shownAt.ContainsKey(f) Then
+                    shownAt(f) = Now
+                    seen.Add(f.GetType().Name)
+                End If
+                If TypeOf f Is PrintPreviewDialog Then
+                    If Now < shownAt(f).AddMilliseconds(1500) Then Return False
+                    shownAt.Remove(f)
+                    f.Close()
+                    Return True
+                End If
+                Dim ok As Button = Flatten(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "OK")
+                If ok IsNot Nothing Then ok.PerformClick() Else f.DialogResult = DialogResult.OK
+                Return True
+            End Function
+    End Sub
+
+    ''' <summary>Runs a print and returns the text of the new PDF holding the marker (other test runs
+    ''' may print at the same time), or Nothing after 30 seconds.</summary>
+    Public Function Printed(ByVal marker As String, ByVal print As Action) As String
+        Dim dirs As String() = {Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF"), "/root/PDF", "/var/spool/cups-pdf/ANONYMOUS"}
+        Dim pdfs As Func(Of String()) = Function() dirs.Where(Function(d) Directory.Exists(d)).SelectMany(Function(d) Directory.GetFiles(d, "*.pdf")).ToArray()
+        Dim before As New HashSet(Of String)(pdfs())
+        print()
+        Dim until As Date = Now.AddSeconds(30)
+        Do While Now < until
+            Pump(300)
+            For Each made As String In pdfs().Where(Function(x) Not before.Contains(x))
+                before.Add(made)
+                Pump(1000)
+                Dim psi As New ProcessStartInfo("pdftotext", "-layout """ & made & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+                Using p As Process = Process.Start(psi)
+                    Dim text As String = p.StandardOutput.ReadToEnd()
+                    p.WaitForExit()
+                    If text.Contains(marker) Then Return text
+                End Using
+            Next
+        Loop
+        Return Nothing
+    End Function
+
     ''' <summary>The last message box text shown, or Nothing.</summary>
     Public Function LastShown() As String
         Return If(Shown.Count = 0, Nothing, Shown(Shown.Count - 1))
@@ -138,6 +184,19 @@ Public Module Ledger
         Dim m As FELedger.MDIFEL = FELedger.My.MyProject.Forms.MDIFEL
         m.Show()
         Pump(300)
+        Return m
+    End Function
+
+    ''' <summary>Starts on the ledger and closes the ledger window the start opens (ウィンドウ > すべて閉じる).</summary>
+    Public Function StartClosed(ByVal file As String) As FELedger.MDIFEL
+        Dim m As FELedger.MDIFEL = Ledger.Start(file)
+        Dim until As Date = Now.AddSeconds(5)
+        Do While m.Timer1.Enabled AndAlso Now < until
+            Ui.Pump(50)
+        Loop
+        Ui.Pump(200)
+        m.CloseAllToolStripMenuItem.PerformClick()
+        Ui.Pump(200)
         Return m
     End Function
 

@@ -83,45 +83,6 @@ Public Class ItemTests
         Ui.Pump(50)
     End Sub
 
-    ''' <summary>Answers print and page-setup dialogs with OK and closes the preview, noting each.</summary>
-    Private Shared Sub OkDialogs(ByVal seen As List(Of String))
-        Ui.OnDialog =
-            Function(d As Form) As Boolean
-                seen.Add(d.GetType().Name)
-                If TypeOf d Is PrintPreviewDialog Then
-                    d.Close()
-                Else
-                    Dim ok As Button = Ui.Flatten(d).OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "OK")
-                    If ok IsNot Nothing Then ok.PerformClick() Else d.DialogResult = DialogResult.OK
-                End If
-                Return True
-            End Function
-    End Sub
-
-    ''' <summary>Runs a print and returns the text of the PDF that cups-pdf makes of it.</summary>
-    Private Shared Function Printed(ByVal marker As String, ByVal print As Action) As String
-        Dim dirs As String() = {"/root/PDF", "/var/spool/cups-pdf/ANONYMOUS", Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")}
-        Dim pdfs As Func(Of String()) = Function() dirs.Where(Function(d) Directory.Exists(d)).SelectMany(Function(d) Directory.GetFiles(d, "*.pdf")).ToArray()
-        Dim before As New HashSet(Of String)(pdfs())
-        print()
-        Dim until As Date = Now.AddSeconds(30)
-        Do While Now < until
-            Ui.Pump(300)
-            For Each made As String In pdfs().Where(Function(p) Not before.Contains(p))
-                before.Add(made)
-                Ui.Pump(1000)
-                Dim psi As New ProcessStartInfo("pdftotext", "-layout """ & made & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-                Using p As Process = Process.Start(psi)
-                    Dim text As String = p.StandardOutput.ReadToEnd()
-                    p.WaitForExit()
-                    ' Other windows of other test runs may print at the same time.
-                    If text.Contains(marker) Then Return text
-                End Using
-            Next
-        Loop
-        Throw New Exception("no PDF was printed")
-    End Function
-
     ''' <summary>The number of pages in a PDF's text.</summary>
     Private Shared Function Pages(ByVal text As String) As Integer
         Return text.Count(Function(c) c = ControlChars.FormFeed)
@@ -303,10 +264,10 @@ Public Class ItemTests
         Ui.Sta(
             Sub()
                 Dim f As FELedger.Frm_KFormat = OpenKFormat(Start(file))
-                OkDialogs(seen)
+                Ui.OkDialogs(seen)
                 f.PrintPreviewToolStripMenuItem.PerformClick()
                 f.PrintSetupToolStripMenuItem.PerformClick()
-                text = Printed("項目一覧", Sub() f.PrintToolStripMenuItem.PerformClick())
+                text = Ui.Printed("項目一覧", Sub() f.PrintToolStripMenuItem.PerformClick())
             End Sub)
         ' The rows' texts are drawn in layout rectangles, which Mono's libgdiplus clips in device
         ' pixels under a millimetre page unit, so only the title and the frame reach the PDF.
@@ -377,8 +338,8 @@ Public Class ItemTests
                 Dim f As FELedger.Frm_KFormat = OpenKFormat(Start(file))
                 f.PrintDocument1.DefaultPageSettings.Margins.Top = 330
                 f.PrintDocument1.DefaultPageSettings.Margins.Bottom = 330
-                OkDialogs(New List(Of String))
-                text = Printed("項目一覧", Sub() f.PrintToolStripMenuItem.PerformClick())
+                Ui.OkDialogs(New List(Of String))
+                text = Ui.Printed("項目一覧", Sub() f.PrintToolStripMenuItem.PerformClick())
             End Sub)
         Assert.Equal(2, Pages(text))
     End Sub
@@ -519,10 +480,10 @@ Public Class ItemTests
         Ui.Sta(
             Sub()
                 Dim f As FELedger.Frm_KAlloc = OpenKAlloc(Start(file))
-                OkDialogs(seen)
+                Ui.OkDialogs(seen)
                 f.PrintPreviewToolStripMenuItem.PerformClick()
                 f.PrintSetupToolStripMenuItem.PerformClick()
-                text = Printed("【 空調 】の項目リスト", Sub() f.PrintToolStripMenuItem.PerformClick())
+                text = Ui.Printed("【 空調 】の項目リスト", Sub() f.PrintToolStripMenuItem.PerformClick())
                 Ui.OnDialog = Nothing
                 Mouse(f.MSHFlexGrid1, 30, RowY(1))
                 f.AddListB.PerformClick()
@@ -597,8 +558,8 @@ Public Class ItemTests
                 Dim f As FELedger.Frm_KAlloc = OpenKAlloc(Start(file))
                 f.PrintDocument1.DefaultPageSettings.Margins.Top = 375
                 f.PrintDocument1.DefaultPageSettings.Margins.Bottom = 375
-                OkDialogs(New List(Of String))
-                text = Printed("【 空調 】の項目リスト", Sub() f.PrintToolStripMenuItem.PerformClick())
+                Ui.OkDialogs(New List(Of String))
+                text = Ui.Printed("【 空調 】の項目リスト", Sub() f.PrintToolStripMenuItem.PerformClick())
             End Sub)
         Assert.Equal(2, Pages(text))
     End Sub

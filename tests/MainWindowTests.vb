@@ -196,18 +196,6 @@ Public Class MainWindowTests
         Return m
     End Function
 
-    ''' <summary>Starts on the ledger and closes the ledger window the start opens (ウィンドウ > すべて閉じる).</summary>
-    Private Shared Function StartClosed(ByVal file As String) As FELedger.MDIFEL
-        Dim m As FELedger.MDIFEL = Ledger.Start(file)
-        Dim until As Date = Now.AddSeconds(5)
-        Do While m.Timer1.Enabled AndAlso Now < until
-            Ui.Pump(50)
-        Loop
-        Ui.Pump(200)
-        m.CloseAllToolStripMenuItem.PerformClick()
-        Ui.Pump(200)
-        Return m
-    End Function
 
     Private Shared Function KeepLog() As Byte()
         Return If(IO.File.Exists(FELedger.SetubiModule.LogFile), IO.File.ReadAllBytes(FELedger.SetubiModule.LogFile), Nothing)

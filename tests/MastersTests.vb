@@ -106,51 +106,6 @@ Public Class MastersTests
             box.Text &= p
         Next
     End Sub
-
-    ''' <summary>Answers the print, page setup and preview dialogs with OK (the preview is closed
-    ''' once it has been shown a while); records the dialogs' types.</summary>
-    Private Shared Function Dialogs(ByVal seen As List(Of String)) As Func(Of Form, Boolean)
-        Dim shownAt As New Dictionary(Of Form, Date)
-        Return Function(f As Form) As Boolean
-                   If Not shownAt.ContainsKey(f) Then
-                       shownAt(f) = Now
-                       seen.Add(f.GetType().Name)
-                   End If
-                   If TypeOf f Is PrintPreviewDialog Then
-                       If Now < shownAt(f).AddMilliseconds(1500) Then Return False
-                       shownAt.Remove(f)
-                       f.Close()
-                       Return True
-                   End If
-                   Dim ok As Button = Ui.Flatten(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "OK")
-                   If ok IsNot Nothing Then ok.PerformClick() Else f.DialogResult = DialogResult.OK
-                   Return True
-               End Function
-    End Function
-
-    ''' <summary>Runs a print and returns the text of the new PDF holding the marker (other test runs
-    ''' may print at the same time), or Nothing after 30 seconds.</summary>
-    Private Shared Function Printed(ByVal marker As String, ByVal print As Action) As String
-        Dim dirs As String() = {Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF"), "/root/PDF", "/var/spool/cups-pdf/ANONYMOUS"}
-        Dim pdfs As Func(Of String()) = Function() dirs.Where(Function(d) Directory.Exists(d)).SelectMany(Function(d) Directory.GetFiles(d, "*.pdf")).ToArray()
-        Dim before As New HashSet(Of String)(pdfs())
-        print()
-        Dim until As Date = Now.AddSeconds(30)
-        Do While Now < until
-            Ui.Pump(300)
-            For Each made As String In pdfs().Where(Function(x) Not before.Contains(x))
-                before.Add(made)
-                Ui.Pump(1000)
-                Dim psi As New ProcessStartInfo("pdftotext", "-layout """ & made & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-                Using p As Process = Process.Start(psi)
-                    Dim text As String = p.StandardOutput.ReadToEnd()
-                    p.WaitForExit()
-                    If text.Contains(marker) Then Return text
-                End Using
-            Next
-        Loop
-        Return Nothing
-    End Function
 #End Region
 
 #Region "Frm_Masta0 jobs"
@@ -378,10 +333,10 @@ Public Class MastersTests
             Sub()
                 Dim f As FELedger.Frm_Masta0 = Open0(file)
                 f.SSTab1.SelectedIndex = 1
-                Ui.OnDialog = Dialogs(seen)
+                Ui.OkDialogs(seen)
                 f.PrintPreviewToolStripMenuItem.PerformClick()
                 f.PrintSetupToolStripMenuItem.PerformClick()            ' OK then shows the preview
-                text = Printed(FELedger.basWinAPI.myStep2 & "一覧", Sub() f.PrintToolStripMenuItem.PerformClick())
+                text = Ui.Printed(FELedger.basWinAPI.myStep2 & "一覧", Sub() f.PrintToolStripMenuItem.PerformClick())
             End Sub)
         Assert.Equal({"PrintPreviewDialog", "DialogForm", "PrintPreviewDialog", "DialogForm"}, seen)
         Assert.NotNull(text)
@@ -690,10 +645,10 @@ Public Class MastersTests
             Sub()
                 Dim f As FELedger.Frm_Masta1 = Open1(file)
                 f.SSTab1.SelectedIndex = 1
-                Ui.OnDialog = Dialogs(seen)
+                Ui.OkDialogs(seen)
                 f.PrintPreviewToolStripMenuItem.PerformClick()
                 f.PrintSetupToolStripMenuItem.PerformClick()            ' OK then shows the preview
-                text = Printed(FELedger.basWinAPI.myStep3 & "小分類一覧", Sub() f.PrintToolStripMenuItem.PerformClick())
+                text = Ui.Printed(FELedger.basWinAPI.myStep3 & "小分類一覧", Sub() f.PrintToolStripMenuItem.PerformClick())
             End Sub)
         Assert.Equal({"PrintPreviewDialog", "DialogForm", "PrintPreviewDialog", "DialogForm"}, seen)
         Assert.NotNull(text)

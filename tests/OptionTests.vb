@@ -192,19 +192,4 @@ Public Class OptionTests
                 Assert.Equal(1, FELedger.My.Settings.rkiDtRecCount)
             End Sub)
     End Sub
-
-    ''' <summary>Starts on the ledger and closes the ledger window the start opens.</summary>
-    Private Shared Function StartClosed(ByVal file As String) As FELedger.MDIFEL
-        Dim m As FELedger.MDIFEL = Ledger.Start(file)
-        Dim until As Date = Now.AddSeconds(5)
-        Do While m.Timer1.Enabled AndAlso Now < until
-            Ui.Pump(50)
-        Loop
-        Ui.Pump(200)
-        For Each f As Form In m.MdiChildren
-            f.Close()
-        Next
-        Ui.Pump(200)
-        Return m
-    End Function
 End Class
