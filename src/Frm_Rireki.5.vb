@@ -347,6 +347,9 @@ okJump:
 
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click
         If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            ' A preview leaves its own controller on the document (Mono), which would print to
+            ' the preview again instead of the printer.
+            PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

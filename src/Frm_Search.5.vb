@@ -618,6 +618,9 @@ Partial Friend Class Frm_Search
 
         '--- プリンタが選択されたらそのプリンタに印刷する
         If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            ' A preview leaves its own controller on the document (Mono), which would print to
+            ' the preview again instead of the printer.
+            PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
             PrintDocument1.Print()
         End If
 

@@ -674,6 +674,8 @@ Partial Friend Class Frm_Setubi
 			MSHFlexGrid1.Col = 5
 			
 			Call MSFGEdit1(Me.MSHFlexGrid1, Me.Text1)
+			' The edits stay pending, so leaving the record still asks to save them.
+			Exit Sub
 		End If
 		
 		Changeflg = False

@@ -102,7 +102,8 @@ Public Module Ui
     End Function
 
     ''' <summary>Answers the print, page setup and preview dialogs with OK (the preview is closed
-    ''' once it has been shown a while); records the dialogs' types.</summary>
+    ''' once it has been shown a while); records the dialogs' types, a preview that shows no page as
+    ''' "PrintPreviewDialog (blank)".</summary>
     Public Sub OkDialogs(ByVal seen As List(Of String))
         Dim shownAt As New Dictionary(Of Form, Date)
         OnDialog =
@@ -114,6 +115,7 @@ Public Module Ui
                 If TypeOf f Is PrintPreviewDialog Then
                     If Now < shownAt(f).AddMilliseconds(1500) Then Return False
                     shownAt.Remove(f)
+                    If Not PageShown(CType(f, PrintPreviewDialog)) Then seen(seen.LastIndexOf("PrintPreviewDialog")) &= " (blank)"
                     f.Close()
                     Return True
                 End If
@@ -122,6 +124,22 @@ Public Module Ui
                 Return True
             End Function
     End Sub
+
+    ''' <summary>True when the preview shows a page (white paper), not only its grey background.</summary>
+    Private Function PageShown(ByVal d As PrintPreviewDialog) As Boolean
+        Dim c As PrintPreviewControl = d.PrintPreviewControl
+        Dim r As Rectangle = c.RectangleToScreen(c.ClientRectangle)
+        Using b As New Bitmap(r.Width, r.Height), g As Graphics = Graphics.FromImage(b)
+            g.CopyFromScreen(r.Location, Point.Empty, r.Size)
+            Dim white As Integer = 0
+            For x As Integer = 0 To b.Width - 1 Step 4
+                For y As Integer = 0 To b.Height - 1 Step 4
+                    If b.GetPixel(x, y).ToArgb() = Color.White.ToArgb() Then white += 1
+                Next
+            Next
+            Return white > 100
+        End Using
+    End Function
 
     ''' <summary>Runs a print and returns the text of the new PDF holding the marker (other test runs
     ''' may print at the same time), or Nothing after 30 seconds.</summary>

@@ -305,8 +305,9 @@ Public Class HistorySearchTests
     End Sub
 
     ''' <summary>
-    ''' Job 5: a header double-click sorts the list; 印刷 prints it with each entry's 設備 name, the
-    ''' last entry carried to a second page when the margins leave room for two; プレビュー shows it.
+    ''' Job 5: a header double-click sorts the list; プレビュー shows it; 印刷 then prints it with each
+    ''' entry's 設備 name, the last entry carried to a second page when the margins leave room for
+    ''' two; プレビュー shows it again.
     ''' (ページの設定 hung here when run after SearchSortsPrintsAndOpensAHit in one process: left out.)
     ''' </summary>
     <Fact>
@@ -330,14 +331,14 @@ Public Class HistorySearchTests
                 ' Each row's 設備 name is looked up through the 設備 combos while printing.
                 Dim names As New List(Of String)
                 AddHandler f.ComboB1.SelectedIndexChanged, Sub() names.Add(f.ComboB1.Text)
+                f.PrintPreviewToolStripMenuItem.PerformClick()
                 Dim text As String = Ui.Printed("故障履歴一覧", Sub() f.PrintToolStripMenuItem.PerformClick())
                 ' Mono's libgdiplus clips the rows' texts (layout rectangles under a millimetre page
                 ' unit), so the PDF holds the title of each page and the frames.
                 Assert.Equal(2, text.Count(Function(c) c = ControlChars.FormFeed))
                 Assert.Contains("空調機B", names)
                 f.PrintPreviewToolStripMenuItem.PerformClick()
-                Assert.Equal(2, seen.Count)
-                Assert.Equal(1, seen.Where(Function(n) n = "PrintPreviewDialog").Count())
+                Assert.Equal({"PrintPreviewDialog", "DialogForm", "PrintPreviewDialog"}, seen)
             End Sub)
     End Sub
 
@@ -488,8 +489,8 @@ Public Class HistorySearchTests
     End Sub
 
     ''' <summary>
-    ''' Frm_Search job 2: a header double-click sorts the hits; 印刷 / プレビュー / ページの設定 print them; a
-    ''' row double-click opens the ledger at that record.
+    ''' Frm_Search job 2: a header double-click sorts the hits; プレビュー, then 印刷, then プレビュー and
+    ''' ページの設定 show and print them; a row double-click opens the ledger at that record.
     ''' </summary>
     <Fact>
     Public Sub SearchSortsPrintsAndOpensAHit()
@@ -504,11 +505,12 @@ Public Class HistorySearchTests
                 Assert.Equal("AC-100,12,7.5", Codes(s.MSHFlexGrid1, 4))
                 Dim seen As New List(Of String)
                 Ui.OkDialogs(seen)
+                s.PrintPreviewToolStripMenuItem.PerformClick()
                 Dim text As String = Ui.Printed("検索結果", Sub() s.PrintToolStripMenuItem.PerformClick())
                 Assert.Equal(1, text.Count(Function(c) c = ControlChars.FormFeed))
                 s.PrintPreviewToolStripMenuItem.PerformClick()
                 s.PrintSetupToolStripMenuItem.PerformClick()
-                Assert.Equal(4, seen.Count)
+                Assert.Equal({"PrintPreviewDialog", "DialogForm", "PrintPreviewDialog", "DialogForm", "PrintPreviewDialog"}, seen)
                 Ui.OnDialog = Nothing
                 Dim row As Integer = Enumerable.Range(1, 3).First(Function(r) s.MSHFlexGrid1.get_TextMatrix(r, 4) = "12")
                 ClickCell(s.MSHFlexGrid1, row, 3, twice:=True)

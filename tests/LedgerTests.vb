@@ -522,42 +522,34 @@ Public Class LedgerTests
     End Sub
 
     ''' <summary>
-    ''' プレビュー and ページの設定 show the record; 印刷 prints it as a PDF, a row that falls on a new
-    ''' page printed there.
+    ''' プレビュー and ページの設定 show the record's page; 印刷 then prints it as a PDF, a row that falls on
+    ''' a new page printed there; プレビュー shows the page again.
     ''' </summary>
     <Fact>
     Public Sub LedgerPrints()
         Dim file As String = MakeLedger({"003", "設置場所", "", 0, 1})
-        Dim pages As Integer = 0
-        Dim dialogs As New List(Of String)
+        Dim seen As New List(Of String)
         Ui.Sta(
             Sub()
                 Dim m As MDIFEL = Ledger.Start(file)
                 Ui.Pump(1500)
                 Dim f As Frm_Setubi = Setubi(m)
-                AddHandler f.PrintDocument1.PrintPage, Sub(o, e) pages += 1
-                Ui.OnDialog = Function(d As Form) As Boolean
-                                  dialogs.Add(d.GetType().Name)
-                                  d.DialogResult = If(TypeOf d Is PrintPreviewDialog, DialogResult.Cancel, DialogResult.OK)
-                                  Return True
-                              End Function
+                Ui.OkDialogs(seen)
                 f.PrintPreviewToolStripMenuItem.PerformClick()
                 f.PrintSetupToolStripMenuItem.PerformClick()
-                Assert.Equal(3, dialogs.Count)
                 ' Margins that leave room for two of the three rows a page.
                 With f.PrintDocument1.DefaultPageSettings.Margins
                     .Top = 343 : .Bottom = 343
                 End With
-                pages = 0
-                f.PrintToolStripMenuItem.PerformClick()
-                Ui.Pump(500)
-                Assert.Equal(4, dialogs.Count)
-                Assert.Equal(2, pages)
+                Dim text As String = Ui.Printed(f.Label0.Text, Sub() f.PrintToolStripMenuItem.PerformClick())
+                Assert.Equal(2, text.Count(Function(c) c = ControlChars.FormFeed))
+                f.PrintPreviewToolStripMenuItem.PerformClick()
             End Sub)
+        Assert.Equal({"PrintPreviewDialog", "DialogForm", "PrintPreviewDialog", "DialogForm", "PrintPreviewDialog"}, seen)
     End Sub
 
     ''' <summary>
-    ''' The ledger's refusals: text in a number item on any row (E710), a file path over 124
+    ''' The ledger's refusals: text in a number item on any row (E710, the edits left pending), a file path over 124
     ''' characters (E724), a missing attached file ("ファイルが存在しません。").
     ''' </summary>
     <Fact>
@@ -580,6 +572,11 @@ Public Class LedgerTests
                 Assert.Equal(1, g.Row)
                 f.UpdateB.PerformClick()
                 Assert.Equal("数値を入力してください。(E710)", Ui.LastShown())
+                ' The refused save leaves the edits pending: leaving the record asks to save them.
+                Ui.Answer(DialogResult.No)
+                f.NextB1.PerformClick()
+                Assert.Equal("台帳は変更されています。保存しますか？", Ui.LastShown())
+                f.FirstB1.PerformClick()
                 ClickCell(f.MSHFlexGrid2, 1, 4)
                 Assert.True(f.lblState2.Visible)
                 Assert.Equal("ファイルが存在しません。", f.lblState2.Text)
