@@ -41,8 +41,9 @@ Partial Friend Class Frm_KAlloc
 			DA_ks.SelectCommand = OCMDks
 			DA_ks.Fill(DT_ks)
 			' The grids were already cut back to the header row above, so an empty category leaves
-			' both lists empty. The count labels and focus are not touched on this path.
+			' both lists empty, and both count labels show 0. Focus is not touched on this path.
 			If DT_ks.Rows.Count = 0 Then
+				lblGrid2.Text = "( 0 件 )" : lblGrid3.Text = "( 0 件 )"
 				DT_ks.Dispose() : DA_ks.Dispose()
 				OCMDks.Dispose()
 				Exit Sub
@@ -135,6 +136,8 @@ Partial Friend Class Frm_KAlloc
 			MSHFlexGrid2.Visible = True
 			MSHFlexGrid3.Visible = True
 		Catch ex As Exception
+			MSHFlexGrid2.Visible = True
+			MSHFlexGrid3.Visible = True
 			Dim msg As String
 			msg = "内部処理ｴﾗｰが発生しました。(E504)" & vbNewLine & ex.Message
 			MessageBox.Show(msg, "読込みｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -161,6 +164,8 @@ Partial Friend Class Frm_KAlloc
 				.Visible = True
 				' --------------------
 				lblGrid2.Text = "( " & (.Rows - 1) & " 件" & " )"
+			Else
+				lblGrid2.Text = "( 0 件 )"
 			End If
 		End With
 		With MSHFlexGrid3
@@ -175,6 +180,8 @@ Partial Friend Class Frm_KAlloc
 				.Visible = True
 				' --------------------
 				lblGrid3.Text = "( " & (.Rows - 1) & " 件" & " )"
+			Else
+				lblGrid3.Text = "( 0 件 )"
 			End If
 		End With
 		' ----------------------------------------
