@@ -54,6 +54,7 @@ Partial Friend Class Frm_KAlloc
                     ' nothing.
                     For Grid2Row = 1 To .Rows - 1
                         .Row = Grid2Row
+                        Cmdo2.Parameters.Clear()
                         Cmdo2.Parameters.Add(New OleDbParameter("@bcode", OleDbType.Char, 3))
                         Cmdo2.Parameters("@bcode").Value = Combo1.Text
                         .Col = 2
@@ -89,6 +90,7 @@ Partial Friend Class Frm_KAlloc
                     Dim Grid2Row As Integer
                     For Grid2Row = 1 To .Rows - 1
                         .Row = Grid2Row
+                        Cmdo2.Parameters.Clear()
                         Cmdo2.Parameters.Add(New OleDbParameter("@bcode", OleDbType.Char, 3))
                         Cmdo2.Parameters("@bcode").Value = Combo1.Text
                         .Col = 2
@@ -161,6 +163,7 @@ Partial Friend Class Frm_KAlloc
                     Dim Grid2Row As Integer
                     For Grid2Row = 1 To .Rows - 1
                         .Row = Grid2Row
+                        Cmdo2.Parameters.Clear()
                         Cmdo2.Parameters.Add(New OleDbParameter("@bcode", OleDbType.Char, 3))
                         Cmdo2.Parameters("@bcode").Value = Combo1.Text
                         .Col = 2
@@ -192,6 +195,7 @@ Partial Friend Class Frm_KAlloc
                     Dim Grid2Row As Integer
                     For Grid2Row = 1 To .Rows - 1
                         .Row = Grid2Row
+                        Cmdo2.Parameters.Clear()
                         Cmdo2.Parameters.Add(New OleDbParameter("@bcode", OleDbType.Char, 3))
                         Cmdo2.Parameters("@bcode").Value = Combo1.Text
                         .Col = 2
@@ -224,6 +228,7 @@ Partial Friend Class Frm_KAlloc
             Mid(intSaveInfo, 4, 1) = "1"
         Catch ex As Exception
             ' A new command carries no leftover @code parameter into the restore statements.
+            Cmdo1.Dispose()
             Cmdo1 = SetubiModule.oConn.CreateCommand
             Cmdo1.CommandText = "DELETE 機器項目割当.* FROM 機器項目割当"
             Cmdo1.ExecuteNonQuery()
