@@ -387,6 +387,7 @@ Partial Friend Class Frm_KAlloc
                 If rsTarget.Rows.Count > 0 Then
                     cmd.CommandText = "SELECT 設備データ.* FROM 設備データ WHERE 設備データ.設備コード=@scode AND 設備データ.項目コード=@kcode AND 設備データ.枝番=@eno"
                     For i = 0 To rsTarget.Rows.Count - 1
+                        cmd.Parameters.Clear()
                         cmd.Parameters.Add(New OleDbParameter("@scode", OleDbType.Char, 3))
                         cmd.Parameters("@scode").Value = rsTarget.Rows(i)(0)
                         cmd.Parameters.Add(New OleDbParameter("@kcode", OleDbType.Char, 3))
@@ -420,6 +421,7 @@ Partial Friend Class Frm_KAlloc
                 If rsTarget.Rows.Count > 0 Then
                     cmd.CommandText = "SELECT 機器データ.* FROM 機器データ WHERE 機器データ.機器コード=@scode AND 機器データ.項目コード=@kcode AND 機器データ.枝番=@eno"
                     For i = 0 To rsTarget.Rows.Count - 1
+                        cmd.Parameters.Clear()
                         cmd.Parameters.Add(New OleDbParameter("@scode", OleDbType.Char, 3))
                         cmd.Parameters("@scode").Value = rsTarget.Rows(i)(0)
                         cmd.Parameters.Add(New OleDbParameter("@kcode", OleDbType.Char, 3))
