@@ -94,6 +94,7 @@ Partial Friend Class Frm_Masta0
 
         Catch ex As Exception
 
+            MSHFlexGrid3.Visible = True
             Dim message As String = "内部処理ｴﾗｰが発生しました。(E203)" & vbCrLf & ex.Message
             LogError = message
             MessageBox.Show(message, "読込みｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
