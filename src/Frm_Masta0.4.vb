@@ -324,7 +324,7 @@ Partial Friend Class Frm_Masta0
                         DCheck = False
                         ' Scrolls only when the match is out of view, then sets TopRow one row
                         ' above it so the row above the match stays in sight.
-                        If G_Row < MSHFlexGrid1.TopRow Or G_Row > MSHFlexGrid1.TopRow + 20 Then
+                        If G_Row < MSHFlexGrid1.TopRow Or G_Row > MSHFlexGrid1.TopRow + 18 Then
                             If G_Row > 1 Then
                                 MSHFlexGrid1.TopRow = G_Row - 1
                             Else
@@ -344,7 +344,7 @@ Partial Friend Class Frm_Masta0
                     If Txt_name.Text = MSHFlexGrid2.get_TextMatrix(G_Row, 2) Then
                         cMsg = "名称がコード[ " & MSHFlexGrid2.get_TextMatrix(G_Row, 1) & " ]と重複しています。"
                         DCheck = False
-                        If G_Row < MSHFlexGrid2.TopRow Or G_Row > MSHFlexGrid2.TopRow + 20 Then
+                        If G_Row < MSHFlexGrid2.TopRow Or G_Row > MSHFlexGrid2.TopRow + 18 Then
                             If G_Row > 1 Then
                                 MSHFlexGrid2.TopRow = G_Row - 1
                             Else
@@ -364,7 +364,7 @@ Partial Friend Class Frm_Masta0
                     If Txt_name.Text = MSHFlexGrid3.get_TextMatrix(G_Row, 2) Then
                         cMsg = "名称がコード[ " & MSHFlexGrid3.get_TextMatrix(G_Row, 1) & " ]と重複しています。"
                         DCheck = False
-                        If G_Row < MSHFlexGrid3.TopRow Or G_Row > MSHFlexGrid3.TopRow + 20 Then
+                        If G_Row < MSHFlexGrid3.TopRow Or G_Row > MSHFlexGrid3.TopRow + 18 Then
                             If G_Row > 1 Then
                                 MSHFlexGrid3.TopRow = G_Row - 1
                             Else
@@ -441,6 +441,7 @@ Partial Friend Class Frm_Masta0
                     MessageBox.Show(str_Message, "削除ｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
         End Select
+        cmd_Count.Dispose()
     End Function
 
     ''' <summary>
