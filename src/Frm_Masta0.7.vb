@@ -235,6 +235,8 @@ Partial Friend Class Frm_Masta0
         ' The outer frame covers the header and every drawn row, e.g. 38 rows give J = 39 and a
         ' height of 234 mm.
         e.Graphics.DrawRectangle(pDic, PriMarg.Left, p2, p3, J * 6)
+        pDic.Dispose() : pDic1.Dispose() : pDic2.Dispose() : pDic3.Dispose() : pDic4.Dispose()
+        LGBr.Dispose() : HBr.Dispose() : F14B.Dispose() : F10.Dispose() : StrFmt.Dispose()
     End Sub
 
     Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
