@@ -411,6 +411,7 @@ Partial Friend Class Frm_Masta1
                         GoTo Exit_Function
                     End If
                     cmd.CommandText = "SELECT COUNT(*) FROM 履歴データ WHERE 設備コード = @keycode"
+                    cmd.Parameters.Clear()
                     cmd.Parameters.Add(New Data.OleDb.OleDbParameter("@keycode", OleDb.OleDbType.Char, 3))
                     cmd.Parameters("@keycode").Value = MSHFlexGrid1.get_TextMatrix(MSHFlexGrid1.Row, 1)
                     wkRecordCount = cmd.ExecuteScalar
@@ -429,6 +430,7 @@ Partial Friend Class Frm_Masta1
                         GoTo Exit_Function
                     Else
                         cmd.CommandText = "SELECT COUNT(*) FROM 履歴データ WHERE 機器コード = @keycode"
+                        cmd.Parameters.Clear()
                         cmd.Parameters.Add(New Data.OleDb.OleDbParameter("@keycode", OleDb.OleDbType.Char, 3))
                         cmd.Parameters("@keycode").Value = MSHFlexGrid2.get_TextMatrix(MSHFlexGrid2.Row, 1)
                         wkRecordCount = cmd.ExecuteScalar
@@ -471,6 +473,7 @@ Exit_Function:
                         GoTo Exit_Function
                     End If
                     cmd.CommandText = "SELECT COUNT(*) FROM 履歴データ WHERE 設備コード = @keycode"
+                    cmd.Parameters.Clear()
                     cmd.Parameters.Add(New Data.OleDb.OleDbParameter("@keycode", OleDb.OleDbType.Char, 3))
                     cmd.Parameters("@keycode").Value = MSHFlexGrid1.get_TextMatrix(MSHFlexGrid1.Row, 1)
                     wkRecordCount = cmd.ExecuteScalar
@@ -489,6 +492,7 @@ Exit_Function:
                         GoTo Exit_Function
                     Else
                         cmd.CommandText = "SELECT COUNT(*) FROM 履歴データ WHERE 機器コード = @keycode"
+                        cmd.Parameters.Clear()
                         cmd.Parameters.Add(New Data.OleDb.OleDbParameter("@keycode", OleDb.OleDbType.Char, 3))
                         cmd.Parameters("@keycode").Value = MSHFlexGrid2.get_TextMatrix(MSHFlexGrid2.Row, 1)
                         wkRecordCount = cmd.ExecuteScalar
