@@ -348,7 +348,7 @@ Partial Class Frm_Masta1
                         ' 19 rows are visible starting at TopRow. If the row lies outside them, it
                         ' becomes the bottom visible row: for row 30, TopRow becomes 12.
                         If ct < .TopRow Or ct > .TopRow + 18 Then
-                            If ct > 1 Then
+                            If ct > 18 Then
                                 .TopRow = ct - 18
                             Else
                                 .TopRow = ct
@@ -372,7 +372,7 @@ Partial Class Frm_Masta1
                         Next
 
                         If ct < .TopRow Or ct > .TopRow + 18 Then
-                            If ct > 1 Then
+                            If ct > 18 Then
                                 .TopRow = ct - 18
                             Else
                                 .TopRow = ct
@@ -531,6 +531,7 @@ Partial Class Frm_Masta1
                                 ' Reading cells through .Row, .Col and .Text moves the grid's
                                 ' current cell; the selected row is put back after the loop. FlxSet
                                 ' is held True while this runs.
+                                cmd.Parameters.Clear()
                                 .Row = ct
                                 .Col = 1
                                 cmd.Parameters.Add(New OleDb.OleDbParameter("@code", OleDb.OleDbType.Char, 3))
@@ -562,6 +563,7 @@ Partial Class Frm_Masta1
                             FlxSet = True
                             Dim wRow As Integer = .Row
                             For ct = 1 To .Rows - 1
+                                cmd.Parameters.Clear()
                                 .Row = ct
                                 .Col = 1
                                 cmd.Parameters.Add(New OleDb.OleDbParameter("@code", OleDb.OleDbType.Char, 3))
