@@ -285,6 +285,16 @@ Partial Friend Class Frm_Masta1
         '外枠罫線
         e.Graphics.DrawRectangle(myOutLine, PriMarg.Left, stY, myL, i * 1 * 6)
 
+        myOutLine.Dispose()
+        myVertical.Dispose()
+        myHorizontal.Dispose()
+        myBold.Dispose()
+        myGrad.Dispose()
+        myHatch.Dispose()
+        myMidasi.Dispose()
+        myMojihan.Dispose()
+        myStrPos.Dispose()
+
     End Sub
 
     Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
