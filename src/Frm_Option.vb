@@ -146,20 +146,25 @@ Exit_Form1_load:
             w1 = Step1Info.Text
             w2 = Step2Info.Text
             w3 = Step3Info.Text
-            ' A blank description is not written, so the file keeps any earlier value for that
-            ' key.
+            ' A blank description is written as an empty value, so no earlier value is kept.
             If (Len(Trim(w1)) > 0) Then
                 ret = WritePrivateProfileString("ItemInfo", "step1", w1, iniFileName)
+            Else
+                ret = WritePrivateProfileString("ItemInfo", "step1", "", iniFileName)
             End If
         End If
         If (ret <> 0) Then
             If (Len(Trim(w2)) > 0) Then
                 ret = WritePrivateProfileString("ItemInfo", "step2", w2, iniFileName)
+            Else
+                ret = WritePrivateProfileString("ItemInfo", "step2", "", iniFileName)
             End If
         End If
         If (ret <> 0) Then
             If (Len(Trim(w3)) > 0) Then
                 ret = WritePrivateProfileString("ItemInfo", "step3", w3, iniFileName)
+            Else
+                ret = WritePrivateProfileString("ItemInfo", "step3", "", iniFileName)
             End If
         End If
 
@@ -175,18 +180,31 @@ Exit_Form1_load:
                             MessageBoxButtons.OK, MessageBoxIcon.Information)
             Button1.Focus()
         Else
-            ' On failure all cached values are cleared, even those already written to the file.
-            myStep1 = Nothing
-            myStep2 = Nothing
-            myStep3 = Nothing
-            myRireki = Nothing
-            myInfo1 = Nothing
-            myInfo2 = Nothing
-            myInfo3 = Nothing
+            ' On failure the cached values are read back from the file, so they match what it holds.
             n = GetLastError()
+            Cache_Reload()
             MessageBox.Show("初期情報の書込みに失敗しました。" & vbCrLf & "(" & n.ToString & ")", "初期設定", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
+    End Sub
+
+    Private Sub Cache_Reload()
+        Dim mystr As New StringBuilder
+        mystr.Capacity = 256
+        GetPrivateProfileString("ItemName", "Step1", myStep1, mystr, mystr.Capacity, iniFileName)
+        myStep1 = mystr.ToString
+        GetPrivateProfileString("ItemName", "Step2", myStep2, mystr, mystr.Capacity, iniFileName)
+        myStep2 = mystr.ToString
+        GetPrivateProfileString("ItemName", "Step3", myStep3, mystr, mystr.Capacity, iniFileName)
+        myStep3 = mystr.ToString
+        GetPrivateProfileString("ItemName", "rireki", myRireki, mystr, mystr.Capacity, iniFileName)
+        myRireki = mystr.ToString
+        GetPrivateProfileString("ItemInfo", "Step1", myInfo1, mystr, mystr.Capacity, iniFileName)
+        myInfo1 = mystr.ToString
+        GetPrivateProfileString("ItemInfo", "Step2", myInfo2, mystr, mystr.Capacity, iniFileName)
+        myInfo2 = mystr.ToString
+        GetPrivateProfileString("ItemInfo", "Step3", myInfo3, mystr, mystr.Capacity, iniFileName)
+        myInfo3 = mystr.ToString
     End Sub
 
     ''' <summary>
@@ -227,7 +245,7 @@ Exit_Form1_load:
     ''' handled by StepInfo_KeyPress, which moves it on to Step2Info.
     ''' </summary>
     Private Sub StepName_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Step1Name.KeyPress, Step2Name.KeyPress, Step3Name.KeyPress, Step1Info.KeyPress
-        Dim n As Integer = Asc(e.KeyChar)
+        Dim n As Integer = AscW(e.KeyChar)
         If (n = 13) Then
             If (sender.Equals(Step1Name)) Then
                 Step2Name.Focus()
@@ -237,7 +255,7 @@ Exit_Form1_load:
                 Step1Info.Focus()
             End If
         End If
-        e.KeyChar = Chr(n)
+        e.KeyChar = ChrW(n)
 
         If (n = 0) Then
             e.Handled = True
@@ -250,7 +268,7 @@ Exit_Form1_load:
     ''' </summary>
     Private Sub StepInfo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Step1Info.KeyPress, Step2Info.KeyPress, Step3Info.KeyPress, RirekiName.KeyPress
 
-        Dim n As Integer = Asc(e.KeyChar)
+        Dim n As Integer = AscW(e.KeyChar)
         If (n = 13) Then
             If (sender.Equals(Step1Info)) Then
                 Step2Info.Focus()
@@ -262,7 +280,7 @@ Exit_Form1_load:
                 Button2.Focus()
             End If
         End If
-        e.KeyChar = Chr(n)
+        e.KeyChar = ChrW(n)
 
         If (n = 0) Then
             e.Handled = True
