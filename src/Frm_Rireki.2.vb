@@ -28,6 +28,7 @@ Partial Class Frm_Rireki
         Dim vi As Date
 
         Dim r As String
+        Dim backedup As Boolean = False
         Hozon = True
 
         sqlcmd = SetubiModule.oConn.CreateCommand
@@ -44,6 +45,7 @@ Partial Class Frm_Rireki
 
             sqlcmd.CommandText = "INSERT INTO 履歴データB SELECT * FROM 履歴データ"
             sqlcmd.ExecuteNonQuery()
+            backedup = True
 
             ' The entry is known by its 履歴コード alone, so the row it had before its 施設/設備/機器
             ' changed goes as well.
@@ -143,7 +145,7 @@ Partial Class Frm_Rireki
                         sqlcmd4.Parameters("@time2").Value = ""
                     End If
                     'メモ
-                    If MemoBox.Text = Nothing Then
+                    If Trim(MemoBox.Text) = Nothing Then
                         ' The memo column holds a reference, not the text: "000" when the box is
                         ' empty, otherwise the entry's code. The text itself goes to <code>.mem
                         ' through TextData_Write.
@@ -271,7 +273,7 @@ Partial Class Frm_Rireki
                         sqlcmd4.Parameters("@time2").Value = ""
                     End If
                     'メモ
-                    If MemoBox.Text = Nothing Then
+                    If Trim(MemoBox.Text) = Nothing Then
                         sqlcmd4.Parameters.Add(New OleDbParameter("@memo", OleDbType.Char, 3))
                         sqlcmd4.Parameters("@memo").Value = "000"
                     Else
@@ -306,14 +308,16 @@ Partial Class Frm_Rireki
             Mid(intSaveInfo, 7, 1) = "1"                              'データ変更あり
 
         Catch ex As Exception
-            ' Restores the table from the backup taken at the start. The form's fields are left as
-            ' they were, so the user can retry.
+            ' Restores the table from the backup taken at the start, when that backup completed.
+            ' The form's fields are left as they were, so the user can retry.
             sqlcmd = SetubiModule.oConn.CreateCommand
-            sqlcmd.CommandText = "DELETE 履歴データ.* FROM 履歴データ"
-            sqlcmd.ExecuteNonQuery()
+            If backedup Then
+                sqlcmd.CommandText = "DELETE 履歴データ.* FROM 履歴データ"
+                sqlcmd.ExecuteNonQuery()
 
-            sqlcmd.CommandText = "INSERT INTO 履歴データ SELECT * FROM 履歴データB"
-            sqlcmd.ExecuteNonQuery()
+                sqlcmd.CommandText = "INSERT INTO 履歴データ SELECT * FROM 履歴データB"
+                sqlcmd.ExecuteNonQuery()
+            End If
 
             Hozon = False
             MessageBox.Show("データの保存に失敗しました。(E804)" + vbCrLf & ex.Message, "書込みｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -434,7 +438,7 @@ Partial Class Frm_Rireki
             ' scrolled so it shows at the bottom. For example, foundit 45 gives TopRow 26, which
             ' shows rows 26 to 45.
             If foundit < MSHFlexGrid1.TopRow Or foundit > MSHFlexGrid1.TopRow + 19 Then
-                If foundit > 1 Then
+                If foundit > 19 Then
                     MSHFlexGrid1.TopRow = foundit - 19                'ヘッダー分-1
                 Else
                     MSHFlexGrid1.TopRow = foundit
@@ -731,7 +735,7 @@ Partial Class Frm_Rireki
             outstreem.Close()
 
         Catch excpt As Exception
-            TextData_Write = True
+            TextData_Write = False
             MessageBox.Show("データ書き込みに失敗しました。(E806)" & vbCrLf & excpt.Message, "ﾃﾞｰﾀ編集", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
