@@ -456,7 +456,7 @@ Partial Friend Class Frm_Rireki
             End If
 
             If Me.ComboSC1.Items.Count > 0 Then
-                If Me.ComboS1.MaxDropDownItems > 10 Then
+                If Me.ComboS1.Items.Count > 10 Then
                     Me.ComboS1.MaxDropDownItems = 10
                 Else
                     Me.ComboS1.MaxDropDownItems = Me.ComboS1.Items.Count
@@ -548,7 +548,7 @@ Partial Friend Class Frm_Rireki
         End Try
         If Me.ComboB1.Items.Count = 0 Then
             GoTo ErrSet
-        ElseIf Me.ComboB1.MaxDropDownItems > 10 Then
+        ElseIf Me.ComboB1.Items.Count > 10 Then
             Me.ComboB1.MaxDropDownItems = 10
         Else
             Me.ComboB1.MaxDropDownItems = Me.ComboB1.Items.Count
@@ -667,7 +667,7 @@ ErrSet:
             Me.ComboK01.SelectedIndex = 0
         End If
         If Me.ComboK1.Items.Count > 0 Then
-            If Me.ComboK1.MaxDropDownItems > 10 Then
+            If Me.ComboK1.Items.Count > 10 Then
                 Me.ComboK1.MaxDropDownItems = 10
             Else
                 Me.ComboK1.MaxDropDownItems = Me.ComboK1.Items.Count
