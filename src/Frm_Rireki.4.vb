@@ -600,11 +600,11 @@ Partial Friend Class Frm_Rireki
         Dim memodatka As String
         Dim i As Integer
 
-        ' Only rows 1 to MSHFlexGrid1.Row - 1 are checked, not the current row itself. With Row =
-        ' 1 the loop does not run and the result is True. Column 7 gives the memo type: "1" allows
-        ' up to 50 characters, and "2" allows up to 10 characters that must pass IsNumeric. Empty
-        ' memos and other types pass. The first failing row shows its message and returns False.
-        For i = 1 To MSHFlexGrid1.Row - 1
+        ' Rows 1 to MSHFlexGrid1.Rows - 1 are checked, whichever row is current. Column 7 gives the
+        ' memo type: "1" allows up to 50 characters, and "2" allows up to 10 characters that must
+        ' pass IsNumeric. Empty memos and other types pass. The first failing row shows its message
+        ' and returns False.
+        For i = 1 To MSHFlexGrid1.Rows - 1
             Memo_text = MSHFlexGrid1.get_TextMatrix(i, 5)
             memodatka = MSHFlexGrid1.get_TextMatrix(i, 7)
 
