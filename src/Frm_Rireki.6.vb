@@ -517,9 +517,9 @@ Partial Friend Class Frm_Rireki
                     ' RadioButton1 chooses which date column is filtered: 日付1 when it is checked,
                     ' 日付2 otherwise.
                     If RadioButton1.Checked = True Then
-                        ValueStr = "日付1 = '" & ComboDate & "'"
+                        ValueStr = "日付1 >= '" & ComboDate & "'"
                     Else
-                        ValueStr = "日付2 = '" & ComboDate & "'"
+                        ValueStr = "日付2 >= '" & ComboDate & "'"
                     End If
                 Case 2 ' DTPicker2 のみ検索
                     If RadioButton1.Checked = True Then
