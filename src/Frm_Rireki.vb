@@ -323,7 +323,7 @@ Partial Friend Class Frm_Rireki
             End If
             .Col = 2
             .Text = "選択"
-            .set_ColAlignmentFixed(3, 4)                                '固定列文字位置(中央)
+            .set_ColAlignmentFixed(2, 4)                                '固定列文字位置(中央)
             .CellForeColor = Color.White
             .CellBackColor = Color.Green
             If MajoVer = 5 Then
