@@ -577,6 +577,16 @@ Partial Friend Class Frm_Search
         ' and every row on this page.
         e.Graphics.DrawRectangle(B1, PriMarg.Left, m, C, n * 6)
 
+        B1.Dispose()
+        B2.Dispose()
+        B3.Dispose()
+        B4.Dispose()
+        FL1.Dispose()
+        FH1.Dispose()
+        PrintFont1.Dispose()
+        PrintFont2.Dispose()
+        PrintStringFormat.Dispose()
+
     End Sub
 
     Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
