@@ -70,6 +70,7 @@ Partial Friend Class Frm_Setubi
 
             Msgflg = 1
 
+            .ResumeLayout(False)
         End With
 
         'アップロードする写真のイメージ
