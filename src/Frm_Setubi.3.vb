@@ -439,6 +439,7 @@ NoData:
                             dt2 = New DataTable
 
                             '値をセットする
+                            oCom.Parameters.Clear()
                             If DataMode = 0 Then '設備
                                 ' Parameters are added in the same order as the placeholders
                                 ' above. The device variant puts @kcode between @bcode and @mcode.
@@ -682,7 +683,7 @@ NoData:
                 ' Each label is placed 23 px below the previous one, one per grid row, so the
                 ' layout assumes rows 23 px high. Label 1 lands on the first row under the header.
                 point.X = .Width - 278
-                point.Y = .Bounds.Top + (23 * i)
+                point.Y = 23 * i
                 ' labelBoxs_Click reads the Tag back to find the clicked row.
                 labelBoxs(i).Tag = i 'タグに行数を代入
                 labelBoxs(i).Size = New System.Drawing.Size(198, 15)
