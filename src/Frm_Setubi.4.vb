@@ -56,6 +56,7 @@ Partial Friend Class Frm_Setubi
                         ' then restores the table.
                         eCommand.Parameters("@eno").Value = CInt(eTheValue)
                         cntS = CInt(eCommand.ExecuteScalar)                                         'レコード数取得・格納
+                        eCommand.Parameters.Clear()
                         ' The code returned here decides which data column a first-grid value goes
                         ' to: 1 is text in データ1, 2 is a number in データ2, and 5 to 10 are text in
                         ' データ4.
@@ -130,9 +131,6 @@ Partial Friend Class Frm_Setubi
                         sqlCommand.Parameters("@eno").Value = CInt(eTheValue)
 
                         sqlCommand.ExecuteNonQuery()
-                        ' The edit mark goes back to "0" only after the statement has run, so a
-                        ' row whose statement threw keeps its "1".
-                        MSHFlexGrid1.set_TextMatrix(gyo1, 8, "0")
                         ' A new command per row starts with an empty parameter list. Reusing this
                         ' one would leave the previous row's parameters ahead of the new ones and
                         ' shift every positional binding.
@@ -158,6 +156,7 @@ Partial Friend Class Frm_Setubi
                         eCommand.Parameters.Add(New OleDb.OleDbParameter("@eno", OleDb.OleDbType.Integer))
                         eCommand.Parameters("@eno").Value = CInt(eTheValue)
                         cntS = CInt(eCommand.ExecuteScalar)                                         'レコード数取得・格納
+                        eCommand.Parameters.Clear()
                         koumokuData = CInt(Koumoku_Search(mTheValue, 0))                            'データ型の取得
 
                         If cntS > 0 Then                                                            '存在する場合
@@ -193,12 +192,20 @@ Partial Friend Class Frm_Setubi
                         sqlCommand.Parameters("@eno").Value = CInt(eTheValue)
 
                         sqlCommand.ExecuteNonQuery()
-                        MSHFlexGrid2.set_TextMatrix(gyo2, 8, "0")
                         sqlCommand.Dispose()
                         sqlCommand = oConn.CreateCommand
                     End If
                 Next
             End If
+
+            ' The edit marks go back to "0" only after every marked row of both grids has been
+            ' saved, so a save that fails keeps all of them.
+            For gyo1 = 1 To MSHFlexGrid1.Rows - 1
+                If MSHFlexGrid1.get_TextMatrix(gyo1, 8) = "1" Then MSHFlexGrid1.set_TextMatrix(gyo1, 8, "0")
+            Next
+            For gyo2 = 1 To MSHFlexGrid2.Rows - 1
+                If MSHFlexGrid2.get_TextMatrix(gyo2, 8) = "1" Then MSHFlexGrid2.set_TextMatrix(gyo2, 8, "0")
+            Next
 
             ' Reached only when every marked row of both grids has been saved. The Mid statement
             ' overwrites the sixth character of intSaveInfo in place, so the string must be at
@@ -276,6 +283,7 @@ Partial Friend Class Frm_Setubi
                         eCommand.Parameters.Add(New OleDb.OleDbParameter("@eno", OleDb.OleDbType.Integer))
                         eCommand.Parameters("@eno").Value = CInt(eTheValue)
                         cntS = CInt(eCommand.ExecuteScalar)                                         'レコード数取得・格納
+                        eCommand.Parameters.Clear()
                         koumokuData = CInt(Koumoku_Search(mTheValue, 0))                            'データ型の取得
 
                         If cntS > 0 Then                                                            '存在する場合
@@ -333,7 +341,6 @@ Partial Friend Class Frm_Setubi
                         sqlCommand.Parameters("@eno").Value = CInt(eTheValue)
 
                         sqlCommand.ExecuteNonQuery()
-                        MSHFlexGrid1.set_TextMatrix(gyo1, 8, "0")
                         sqlCommand.Dispose()
                         sqlCommand = oConn.CreateCommand
                     End If
@@ -359,6 +366,7 @@ Partial Friend Class Frm_Setubi
                         eCommand.Parameters.Add(New OleDb.OleDbParameter("@eno", OleDb.OleDbType.Integer))
                         eCommand.Parameters("@eno").Value = CInt(eTheValue)
                         cntS = CInt(eCommand.ExecuteScalar)                                         'レコード数取得・格納
+                        eCommand.Parameters.Clear()
                         koumokuData = CInt(Koumoku_Search(mTheValue, 0))                            'データ型の取得
 
                         If cntS > 0 Then                                                            '存在する場合
@@ -391,13 +399,19 @@ Partial Friend Class Frm_Setubi
                         sqlCommand.Parameters("@eno").Value = CInt(eTheValue)
 
                         sqlCommand.ExecuteNonQuery()
-                        MSHFlexGrid2.set_TextMatrix(gyo2, 8, "0")
                         sqlCommand.Dispose()
                         sqlCommand = oConn.CreateCommand
                     End If
 
                 Next
             End If
+
+            For gyo1 = 1 To MSHFlexGrid1.Rows - 1
+                If MSHFlexGrid1.get_TextMatrix(gyo1, 8) = "1" Then MSHFlexGrid1.set_TextMatrix(gyo1, 8, "0")
+            Next
+            For gyo2 = 1 To MSHFlexGrid2.Rows - 1
+                If MSHFlexGrid2.get_TextMatrix(gyo2, 8) = "1" Then MSHFlexGrid2.set_TextMatrix(gyo2, 8, "0")
+            Next
 
             Mid(intSaveInfo, 6, 1) = "1"                                                '保存完了フラグセット
 
