@@ -69,6 +69,7 @@ Partial Friend Class Frm_Setubi
 					.Col = 5
 					'データ取り込み
 					Rs2 = New DataTable
+					Com.Parameters.Clear()
 					If DataMode = 0 Then
 						With Com
 							' The OLE DB provider binds parameters by position, not by name. The
@@ -261,10 +262,10 @@ Partial Friend Class Frm_Setubi
 		With PictureBox1
 			.SizeMode = PictureBoxSizeMode.StretchImage
 			
-			' The longer side sets the scale and the aspect ratio is kept. With a 300x200 box, a
-			' 600x300 image becomes 300x150 and a 400x500 image becomes 160x200.
+			' The side that overflows most sets the scale and the aspect ratio is kept. With a 300x200
+			' box, a 600x300 image becomes 300x150 and a 400x500 image becomes 160x200.
 			If (pic_file.Width > PicBoxWidth) Or (pic_file.Height > PicBoxHeight) Then
-				If pic_file.Width > pic_file.Height Then
+				If (pic_file.Width / PicBoxWidth) > (pic_file.Height / PicBoxHeight) Then
 					.Width = PicBoxWidth
 					.Height = (pic_file.Height * (PicBoxWidth / pic_file.Width))
 				Else
@@ -664,7 +665,7 @@ Partial Friend Class Frm_Setubi
 		If (Data_Check()) Then
 			Wtxt = "データを更新します。よろしいですか？"
 			If (MessageBox.Show(Wtxt, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes) Then
-				Call Hozon()
+				If (Hozon() = False) Then Exit Sub
 			Else
 				Exit Sub
 			End If
