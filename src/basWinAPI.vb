@@ -63,9 +63,7 @@ Module basWinAPI
     <DllImport("user32.dll", EntryPoint:="BringWindowToTop")>
     Public Function BringWindowToTop(ByVal hwnd As IntPtr) As IntPtr
     End Function
-    <DllImport("user32.dll", EntryPoint:="GetWindowText")>
-    Public Function GetWindowText(ByVal hwnd As IntPtr, ByVal lpString As String, ByVal cch As Integer) As Integer
-    End Function
+    Public Declare Auto Function GetWindowText Lib "user32.dll" (ByVal hwnd As IntPtr, ByVal lpString As String, ByVal cch As Integer) As Integer
     Declare Function GetClassName Lib "user32.dll" Alias "GetClassNameA" (ByVal hWnd As IntPtr, ByVal lpClassName As String, ByVal nMaxCount As Integer) As Integer
     Public Function GetWindowThreadProcessId(ByVal hwnd As IntPtr, ByRef lpdwProcessId As Integer) As Integer
         Return WinApi.GetWindowThreadProcessId(hwnd, lpdwProcessId)
