@@ -68,7 +68,7 @@ okJump:
         With PictureBox1
             .SizeMode = PictureBoxSizeMode.StretchImage
             If pic_file.Width > PicBoxWidth Or pic_file.Height > PicBoxHeight Then
-                If pic_file.Width > pic_file.Height Then
+                If pic_file.Width / PicBoxWidth > pic_file.Height / PicBoxHeight Then
                     .Width = PicBoxWidth
                     .Height = pic_file.Height * (PicBoxWidth / pic_file.Width)
                 Else
