@@ -836,7 +836,7 @@ Friend Class Frm_Break
     ''' Enter only moves focus to the confirm button; Escape closes the frame.
     ''' </summary>
     Private Sub Txt_name_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Txt_name.KeyPress
-        Dim KeyAscii As Integer = Asc(e.KeyChar)
+        Dim KeyAscii As Integer = AscW(e.KeyChar)
 
         Select Case KeyAscii
             Case System.Windows.Forms.Keys.Enter
@@ -845,7 +845,7 @@ Friend Class Frm_Break
                 CancelB_Click(CancelB, e)
         End Select
 
-        e.KeyChar = Chr(KeyAscii)
+        e.KeyChar = ChrW(KeyAscii)
         If KeyAscii = 0 Then
             e.Handled = True
         End If

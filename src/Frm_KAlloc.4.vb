@@ -611,7 +611,7 @@ Partial Friend Class Frm_KAlloc
     End Sub
 
     Private Sub Txt_cname_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Txt_cname.KeyPress
-        Select Case Asc(e.KeyChar)
+        Select Case AscW(e.KeyChar)
             ' Keys.Enter and Keys.Escape equal the character codes 13 and 27, so they match the
             ' typed character. Enter only moves focus to AddB and does not click it.
             Case System.Windows.Forms.Keys.Enter
@@ -619,8 +619,8 @@ Partial Friend Class Frm_KAlloc
             Case System.Windows.Forms.Keys.Escape
                 CancelB_Click(CancelB, e)
         End Select
-        e.KeyChar = Chr(Asc(e.KeyChar))
-        If Asc(e.KeyChar) = 0 Then
+        e.KeyChar = ChrW(AscW(e.KeyChar))
+        If AscW(e.KeyChar) = 0 Then
             e.Handled = True
         End If
     End Sub

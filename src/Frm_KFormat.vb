@@ -1207,7 +1207,7 @@ Partial Friend Class Frm_KFormat
     End Function
 
     Private Sub Txt_name_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Txt_name.KeyPress, Txt_tani.KeyPress
-        Dim KeyAscii As Integer = Asc(e.KeyChar)
+        Dim KeyAscii As Integer = AscW(e.KeyChar)
         If KeyAscii = 13 Then
             ' Enter moves to the next enabled field. The name box skips the unit when the type is
             ' file or image, or when the position is a heading.
@@ -1225,7 +1225,7 @@ Partial Friend Class Frm_KFormat
         End If
 
         If KeyAscii = System.Windows.Forms.Keys.Escape Then Call CancelB_Click(CancelB, e)
-        e.KeyChar = Chr(KeyAscii)
+        e.KeyChar = ChrW(KeyAscii)
         If KeyAscii = 0 Then
             e.Handled = True
         End If

@@ -260,7 +260,7 @@ Partial Friend Class Frm_Masta0
     Private Sub Txt_kana_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Txt_kana.KeyPress, Txt_name.KeyPress
         Dim KeyAscii As Integer
 
-        KeyAscii = Asc(e.KeyChar)
+        KeyAscii = AscW(e.KeyChar)
 
         If KeyAscii = 13 Then
             If sender.Equals(Txt_kana) = True Then
@@ -274,7 +274,7 @@ Partial Friend Class Frm_Masta0
             CancelB_Click(CancelB, e)
         End If
 
-        e.KeyChar = Chr(KeyAscii)
+        e.KeyChar = ChrW(KeyAscii)
         If KeyAscii = 0 Then
             e.Handled = True
         End If

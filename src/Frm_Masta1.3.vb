@@ -282,8 +282,8 @@ Partial Friend Class Frm_Masta1
         ResumeLayout(False)
     End Sub
     Private Sub Txt_kana_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Txt_kana.KeyPress, Txt_name.KeyPress
-        Dim KeyAscii As Short
-        KeyAscii = Asc(e.KeyChar)
+        Dim KeyAscii As Integer
+        KeyAscii = AscW(e.KeyChar)
         ' Enter moves from name to kana, then to the category combo of the current tab, and Esc
         ' cancels the edit.
         If KeyAscii = 13 Then 'ｶｰｿﾙ移動
@@ -298,7 +298,7 @@ Partial Friend Class Frm_Masta1
             End If
         End If
         If KeyAscii = 27 Then Call CancelB_Click(CancelB, e)
-        e.KeyChar = Chr(KeyAscii)
+        e.KeyChar = ChrW(KeyAscii)
         If KeyAscii = 0 Then e.Handled = True
     End Sub
     Private Sub Combo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Combo20.KeyPress, Combo10.KeyPress
