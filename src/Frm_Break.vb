@@ -277,6 +277,7 @@ Friend Class Frm_Break
         Dim cmd As System.Data.OleDb.OleDbCommand
         Dim ii As Integer
         Dim MsgStr As String
+        Dim backedup As Boolean = False
 
         Hozon = True
 
@@ -289,6 +290,7 @@ Friend Class Frm_Break
 
             cmd.CommandText = "INSERT INTO 故障種別B SELECT * FROM 故障種別"
             cmd.ExecuteNonQuery()
+            backedup = True
 
             cmd.CommandText = "DELETE 故障種別.* FROM 故障種別"
             cmd.ExecuteNonQuery()
@@ -331,11 +333,13 @@ Friend Class Frm_Break
         Catch ex As Exception
             ' The restore empties the live table and copies the backup back, so a partly written
             ' grid never stays in the database.
-            cmd.CommandText = "DELETE 故障種別.* FROM 故障種別"
-            cmd.ExecuteNonQuery()
+            If backedup Then
+                cmd.CommandText = "DELETE 故障種別.* FROM 故障種別"
+                cmd.ExecuteNonQuery()
 
-            cmd.CommandText = "INSERT INTO 故障種別 SELECT * FROM 故障種別B"
-            cmd.ExecuteNonQuery()
+                cmd.CommandText = "INSERT INTO 故障種別 SELECT * FROM 故障種別B"
+                cmd.ExecuteNonQuery()
+            End If
 
             Hozon = False
 

@@ -27,6 +27,7 @@ Partial Friend Class Frm_KAlloc
         HozonS = True
         Dim Cmdo1 As OleDbCommand = SetubiModule.oConn.CreateCommand
         Dim Cmdo2 As OleDbCommand = SetubiModule.oConn.CreateCommand
+        Dim backedup As Boolean = False
         Try
 
             ' The backup in 設備項目割当B must be refilled before the delete below. The Catch block
@@ -35,6 +36,7 @@ Partial Friend Class Frm_KAlloc
             Cmdo1.ExecuteNonQuery()
             Cmdo1.CommandText = "INSERT INTO 設備項目割当B SELECT * FROM 設備項目割当"
             Cmdo1.ExecuteNonQuery()
+            backedup = True
             ' Only rows of this category are removed. Rows of every other category stay as they
             ' are.
             Cmdo1.CommandText = "DELETE 設備項目割当.設備コード From 設備項目割当 WHERE 設備項目割当.分類コード=@code"
@@ -125,10 +127,12 @@ Partial Friend Class Frm_KAlloc
             Mid(intSaveInfo, 4, 1) = "1"
         Catch ex As Exception
             ' Restores every category from the backup, not only the one being saved.
-            Cmdo1.CommandText = "DELETE 設備項目割当.* FROM 設備項目割当"
-            Cmdo1.ExecuteNonQuery()
-            Cmdo1.CommandText = "INSERT INTO 設備項目割当 SELECT * FROM 設備項目割当B"
-            Cmdo1.ExecuteNonQuery()
+            If backedup Then
+                Cmdo1.CommandText = "DELETE 設備項目割当.* FROM 設備項目割当"
+                Cmdo1.ExecuteNonQuery()
+                Cmdo1.CommandText = "INSERT INTO 設備項目割当 SELECT * FROM 設備項目割当B"
+                Cmdo1.ExecuteNonQuery()
+            End If
             HozonS = False
             Dim message As String = "データの保存に失敗しました。(E505)" & vbCrLf & ex.Message
             MessageBox.Show(message, "書込みｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -147,11 +151,13 @@ Partial Friend Class Frm_KAlloc
         HozonK = True
         Dim Cmdo1 As OleDbCommand = SetubiModule.oConn.CreateCommand
         Dim Cmdo2 As OleDbCommand = SetubiModule.oConn.CreateCommand
+        Dim backedup As Boolean = False
         Try
             Cmdo1.CommandText = "DELETE 機器項目割当B.* FROM 機器項目割当B"
             Cmdo1.ExecuteNonQuery()
             Cmdo1.CommandText = "INSERT INTO 機器項目割当B SELECT * FROM 機器項目割当"
             Cmdo1.ExecuteNonQuery()
+            backedup = True
             Cmdo1.CommandText = "DELETE * From 機器項目割当 WHERE 分類コード=@code"
             Cmdo1.Parameters.Add(New OleDbParameter("@code", OleDbType.Char, 3))
             Cmdo1.Parameters("@code").Value = Combo1.Text
@@ -230,10 +236,12 @@ Partial Friend Class Frm_KAlloc
             ' A new command carries no leftover @code parameter into the restore statements.
             Cmdo1.Dispose()
             Cmdo1 = SetubiModule.oConn.CreateCommand
-            Cmdo1.CommandText = "DELETE 機器項目割当.* FROM 機器項目割当"
-            Cmdo1.ExecuteNonQuery()
-            Cmdo1.CommandText = "INSERT INTO 機器項目割当 SELECT * FROM 機器項目割当B"
-            Cmdo1.ExecuteNonQuery()
+            If backedup Then
+                Cmdo1.CommandText = "DELETE 機器項目割当.* FROM 機器項目割当"
+                Cmdo1.ExecuteNonQuery()
+                Cmdo1.CommandText = "INSERT INTO 機器項目割当 SELECT * FROM 機器項目割当B"
+                Cmdo1.ExecuteNonQuery()
+            End If
             HozonK = False
             Dim message As String = "データの保存に失敗しました。(E506)" & vbCrLf & ex.Message
             MessageBox.Show(message, "書込みｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)

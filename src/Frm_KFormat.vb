@@ -484,6 +484,7 @@ Partial Friend Class Frm_KFormat
         Dim cd1 As Integer
         Dim MojiBuf1 As String
         Dim MojiBuf2 As String
+        Dim backedup As Boolean = False
 
         Dim od As OleDb.OleDbCommand = oConn.CreateCommand
         Try
@@ -493,6 +494,7 @@ Partial Friend Class Frm_KFormat
             od.ExecuteNonQuery()
             od.CommandText = "INSERT INTO 項目マスタB SELECT * FROM 項目マスタ"
             od.ExecuteNonQuery()
+            backedup = True
             od.CommandText = "DELETE 項目マスタ.* FROM 項目マスタ"
             od.ExecuteNonQuery()
 
@@ -599,10 +601,12 @@ Partial Friend Class Frm_KFormat
             ' Empties the main table and copies the backup back, so a failure partway through the
             ' inserts leaves the rows that were there before the call.
             od = oConn.CreateCommand()
-            od.CommandText = "DELETE 項目マスタ.* FROM 項目マスタ"
-            od.ExecuteNonQuery()
-            od.CommandText = "INSERT INTO 項目マスタ SELECT * FROM 項目マスタB"
-            od.ExecuteNonQuery()
+            If backedup Then
+                od.CommandText = "DELETE 項目マスタ.* FROM 項目マスタ"
+                od.ExecuteNonQuery()
+                od.CommandText = "INSERT INTO 項目マスタ SELECT * FROM 項目マスタB"
+                od.ExecuteNonQuery()
+            End If
 
             Hozon = False
 

@@ -488,6 +488,7 @@ Partial Friend Class Frm_Masta0
         Dim ret As Boolean = True
         Dim cmd As OleDbCommand
         Dim msgstr As String
+        Dim backedup As Boolean = False
         Try
             ' Each statement runs on its own on oConn, with no enclosing transaction.
             cmd = oConn.CreateCommand
@@ -501,6 +502,7 @@ Partial Friend Class Frm_Masta0
                     cmd.ExecuteNonQuery()
                     cmd.CommandText = "INSERT INTO 施設マスタB SELECT * FROM 施設マスタ"
                     cmd.ExecuteNonQuery()
+                    backedup = True
                     cmd.CommandText = "DELETE 施設マスタ.* FROM 施設マスタ"
                     cmd.ExecuteNonQuery()
                 Case 1
@@ -508,6 +510,7 @@ Partial Friend Class Frm_Masta0
                     cmd.ExecuteNonQuery()
                     cmd.CommandText = "INSERT INTO 設備マスタB SELECT * FROM 設備マスタ"
                     cmd.ExecuteNonQuery()
+                    backedup = True
                     cmd.CommandText = "DELETE 設備マスタ.* FROM 設備マスタ"
                     cmd.ExecuteNonQuery()
                 Case 2
@@ -515,6 +518,7 @@ Partial Friend Class Frm_Masta0
                     cmd.ExecuteNonQuery()
                     cmd.CommandText = "INSERT INTO 機器マスタB SELECT * FROM 機器マスタ"
                     cmd.ExecuteNonQuery()
+                    backedup = True
                     cmd.CommandText = "DELETE 機器マスタ.* FROM 機器マスタ"
                     cmd.ExecuteNonQuery()
             End Select
@@ -643,26 +647,28 @@ Partial Friend Class Frm_Masta0
             ' Rebuilds the live table from its B copy, then reports failure with E208 and returns
             ' False. FlxSet, raised for the row loop, is lowered again.
             FlxSet = False
-            Select Case Index
-                Case 0
-                    cmd = oConn.CreateCommand
-                    cmd.CommandText = "DELETE 施設マスタ.* FROM 施設マスタ"
-                    cmd.ExecuteNonQuery()
-                    cmd.CommandText = "INSERT INTO 施設マスタ SELECT * FROM 施設マスタB"
-                    cmd.ExecuteNonQuery()
-                Case 1
-                    cmd = oConn.CreateCommand
-                    cmd.CommandText = "DELETE 設備マスタ.* FROM 設備マスタ"
-                    cmd.ExecuteNonQuery()
-                    cmd.CommandText = "INSERT INTO 設備マスタ SELECT * FROM 設備マスタB"
-                    cmd.ExecuteNonQuery()
-                Case 2
-                    cmd = oConn.CreateCommand
-                    cmd.CommandText = "DELETE 機器マスタ.* FROM 機器マスタ"
-                    cmd.ExecuteNonQuery()
-                    cmd.CommandText = "INSERT INTO 機器マスタ SELECT * FROM 機器マスタB"
-                    cmd.ExecuteNonQuery()
-            End Select
+            If backedup Then
+                Select Case Index
+                    Case 0
+                        cmd = oConn.CreateCommand
+                        cmd.CommandText = "DELETE 施設マスタ.* FROM 施設マスタ"
+                        cmd.ExecuteNonQuery()
+                        cmd.CommandText = "INSERT INTO 施設マスタ SELECT * FROM 施設マスタB"
+                        cmd.ExecuteNonQuery()
+                    Case 1
+                        cmd = oConn.CreateCommand
+                        cmd.CommandText = "DELETE 設備マスタ.* FROM 設備マスタ"
+                        cmd.ExecuteNonQuery()
+                        cmd.CommandText = "INSERT INTO 設備マスタ SELECT * FROM 設備マスタB"
+                        cmd.ExecuteNonQuery()
+                    Case 2
+                        cmd = oConn.CreateCommand
+                        cmd.CommandText = "DELETE 機器マスタ.* FROM 機器マスタ"
+                        cmd.ExecuteNonQuery()
+                        cmd.CommandText = "INSERT INTO 機器マスタ SELECT * FROM 機器マスタB"
+                        cmd.ExecuteNonQuery()
+                End Select
+            End If
             ret = False
             msgstr = "データの保存に失敗しました。(E208)" & vbCrLf & ex.Message
             Call MessageBox.Show(msgstr, "書込みｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)

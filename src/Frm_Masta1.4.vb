@@ -488,6 +488,7 @@ Partial Class Frm_Masta1
 
         Dim ct As Integer
         Dim cmd As OleDb.OleDbCommand
+        Dim backedup As Boolean = False
 
         Hozon = True
 
@@ -503,6 +504,7 @@ Partial Class Frm_Masta1
                     ' the Catch block rebuilds the live table only from the B table.
                     cmd.CommandText = "INSERT INTO 設備小分類B SELECT * FROM 設備小分類"
                     cmd.ExecuteNonQuery()
+                    backedup = True
                     cmd.CommandText = "DELETE 設備小分類.* FROM 設備小分類"
                     cmd.ExecuteNonQuery()
                 Case 1
@@ -510,6 +512,7 @@ Partial Class Frm_Masta1
                     cmd.ExecuteNonQuery()
                     cmd.CommandText = "INSERT INTO 機器小分類B SELECT * FROM 機器小分類"
                     cmd.ExecuteNonQuery()
+                    backedup = True
                     cmd.CommandText = "DELETE 機器小分類.* FROM 機器小分類"
                     cmd.ExecuteNonQuery()
             End Select
@@ -599,20 +602,22 @@ Partial Class Frm_Masta1
             ' FlxSet, raised for the row loop, is lowered again.
             FlxSet = False
             'ファイル更新をロールバック
-            Select Case Index
-                Case 0
-                    cmd = oConn.CreateCommand
-                    cmd.CommandText = "DELETE 設備小分類.* FROM 設備小分類"
-                    cmd.ExecuteNonQuery()
-                    cmd.CommandText = "INSERT INTO 設備小分類 SELECT * FROM 設備小分類B"
-                    cmd.ExecuteNonQuery()
-                Case 1
-                    cmd = oConn.CreateCommand()
-                    cmd.CommandText = "DELETE 機器小分類.* FROM 機器小分類"
-                    cmd.ExecuteNonQuery()
-                    cmd.CommandText = "INSERT INTO 機器小分類 SELECT * FROM 機器小分類B"
-                    cmd.ExecuteNonQuery()
-            End Select
+            If backedup Then
+                Select Case Index
+                    Case 0
+                        cmd = oConn.CreateCommand
+                        cmd.CommandText = "DELETE 設備小分類.* FROM 設備小分類"
+                        cmd.ExecuteNonQuery()
+                        cmd.CommandText = "INSERT INTO 設備小分類 SELECT * FROM 設備小分類B"
+                        cmd.ExecuteNonQuery()
+                    Case 1
+                        cmd = oConn.CreateCommand()
+                        cmd.CommandText = "DELETE 機器小分類.* FROM 機器小分類"
+                        cmd.ExecuteNonQuery()
+                        cmd.CommandText = "INSERT INTO 機器小分類 SELECT * FROM 機器小分類B"
+                        cmd.ExecuteNonQuery()
+                End Select
+            End If
             Hozon = False
             Dim ErrMsg As String = "データの保存に失敗しました。(E315)" & vbCrLf & exp.Message
             MessageBox.Show(ErrMsg, "書込みｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)

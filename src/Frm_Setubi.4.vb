@@ -19,6 +19,7 @@ Partial Friend Class Frm_Setubi
         Dim cntS As Integer
         Dim errFlg As Boolean = True                                                'エラー時の処理中止用
         Dim gyo1, gyo2 As Integer
+        Dim backedup As Boolean = False
 
         bCommand = oConn.CreateCommand
         eCommand = oConn.CreateCommand                                              '選択施設設備で同一の項目コードのデータを確認
@@ -32,6 +33,7 @@ Partial Friend Class Frm_Setubi
             bCommand.ExecuteNonQuery()
             bCommand.CommandText = "INSERT INTO 設備データB SELECT * FROM 設備データ"
             bCommand.ExecuteNonQuery()
+            backedup = True
 
             ' The key is facility, equipment, item code and branch number. A count above zero
             ' means the row already exists.
@@ -217,10 +219,12 @@ Partial Friend Class Frm_Setubi
             bCommand = oConn.CreateCommand
             ' Rebuilds the table from the copy taken at the start, which also undoes rows already
             ' written earlier in this call.
-            bCommand.CommandText = "DELETE 設備データ.* FROM 設備データ"
-            bCommand.ExecuteNonQuery()
-            bCommand.CommandText = "INSERT INTO 設備データ SELECT * FROM 設備データB"
-            bCommand.ExecuteNonQuery()
+            If backedup Then
+                bCommand.CommandText = "DELETE 設備データ.* FROM 設備データ"
+                bCommand.ExecuteNonQuery()
+                bCommand.CommandText = "INSERT INTO 設備データ SELECT * FROM 設備データB"
+                bCommand.ExecuteNonQuery()
+            End If
             MessageBox.Show("データの保存に失敗しました。" & _
                             "(E706)" & vbCrLf & ex.Message, _
                             "データ保存", MessageBoxButtons.OK, _
@@ -248,6 +252,7 @@ Partial Friend Class Frm_Setubi
         Dim cntS As Integer
         Dim errFlg As Boolean = True                                                'エラー時の処理中止用
         Dim gyo1, gyo2 As Integer
+        Dim backedup As Boolean = False
 
         bCommand = oConn.CreateCommand
         eCommand = oConn.CreateCommand                                              '選択施設設備で同一の項目コードのデータを確認
@@ -260,6 +265,7 @@ Partial Friend Class Frm_Setubi
             bCommand.ExecuteNonQuery()
             bCommand.CommandText = "INSERT INTO 機器データB SELECT * FROM 機器データ"
             bCommand.ExecuteNonQuery()
+            backedup = True
 
             ' The key adds the device code to facility, equipment, item code and branch number. A
             ' count above zero means the row already exists.
@@ -420,10 +426,12 @@ Partial Friend Class Frm_Setubi
             bCommand = oConn.CreateCommand
             ' Rebuilds the table from the copy taken at the start, which also undoes rows already
             ' written earlier in this call.
-            bCommand.CommandText = "DELETE 機器データ.* FROM 機器データ"
-            bCommand.ExecuteNonQuery()
-            bCommand.CommandText = "INSERT INTO 機器データ SELECT * FROM 機器データB"
-            bCommand.ExecuteNonQuery()
+            If backedup Then
+                bCommand.CommandText = "DELETE 機器データ.* FROM 機器データ"
+                bCommand.ExecuteNonQuery()
+                bCommand.CommandText = "INSERT INTO 機器データ SELECT * FROM 機器データB"
+                bCommand.ExecuteNonQuery()
+            End If
             MessageBox.Show("データの保存に失敗しました。" & _
                             "(E706)" & vbCrLf & ex.Message, _
                             "データ保存", MessageBoxButtons.OK, _
