@@ -303,6 +303,7 @@ Friend Class Frm_Break
                     "VALUES(@code, @name)"
 
                 For ii = 1 To (MSHFlexGrid1.Rows - 1)
+                    cmd.Parameters.Clear()
                     With MSHFlexGrid1
                         .Row = ii
 

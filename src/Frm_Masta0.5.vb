@@ -538,6 +538,7 @@ Partial Friend Class Frm_Masta0
                             FlxSet = True
                             Dim Xm As Integer, wRow As Integer = .Row
                             For Xm = 1 To .Rows - 1
+                                cmd.Parameters.Clear()
                                 ' 行選択
                                 .Row = Xm
 
@@ -572,6 +573,7 @@ Partial Friend Class Frm_Masta0
                             FlxSet = True
                             Dim Xm As Integer, wRow As Integer = .Row
                             For Xm = 1 To .Rows - 1
+                                cmd.Parameters.Clear()
                                 ' 行選択
                                 .Row = Xm
 
@@ -607,6 +609,7 @@ Partial Friend Class Frm_Masta0
                             FlxSet = True
                             Dim Xm As Integer, wRow As Integer = .Row
                             For Xm = 1 To .Rows - 1
+                                cmd.Parameters.Clear()
                                 ' 行選択
                                 .Row = Xm
 

@@ -239,8 +239,8 @@ Friend Class Frm_TreeKou
                                                      " WHERE 設備機器連結.施設コード=@scode AND 設備機器連結.設備コード=@bcode"
                                 GRsCmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@scode", System.Data.OleDb.OleDbType.Char, 3))
                                 GRsCmd.Parameters("@scode").Value = sisCode
+                                GRsCmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@bcode", System.Data.OleDb.OleDbType.Char, 3))
                                 For i = 0 To StbRs.Rows.Count - 1
-                                    GRsCmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@bcode", System.Data.OleDb.OleDbType.Char, 3))
                                     GRsCmd.Parameters("@bcode").Value = StbRs.Rows(i).Item(0)
                                     GCntRs = CInt(GRsCmd.ExecuteScalar)
                                     If GCntRs = 0 Then Combo1.Items.Add(StbRs.Rows(i).Item(1))
@@ -263,8 +263,8 @@ Friend Class Frm_TreeKou
                                 GRs2Cmd.Parameters("@scode").Value = sisCode
                                 GRs2Cmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@bcode", System.Data.OleDb.OleDbType.Char, 3))
                                 GRs2Cmd.Parameters("@bcode").Value = stbCode
+                                GRs2Cmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@kcode", System.Data.OleDb.OleDbType.Char, 3))
                                 For i = 0 To SkbRs.Rows.Count - 1
-                                    GRs2Cmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@kcode", System.Data.OleDb.OleDbType.Char, 3))
                                     GRs2Cmd.Parameters("@kcode").Value = SkbRs.Rows(i).Item(0)
                                     GCntRs = CInt(GRs2Cmd.ExecuteScalar)
                                     If GCntRs = 0 Then Combo1.Items.Add(SkbRs.Rows(i).Item(1))
@@ -292,9 +292,9 @@ Friend Class Frm_TreeKou
                                     GRsCmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@scode", System.Data.OleDb.OleDbType.Char, 3))
                                     GRsCmd.Parameters("@scode").Value = sisCode
                                     stbCode = StbCode_Kensaku(pathstr(1))  '選択データ
+                                    GRsCmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@bcode", System.Data.OleDb.OleDbType.Char, 3))
                                     For i = 0 To StbRs.Rows.Count - 1
                                         If StbRs.Rows(i).Item(0) <> stbCode Then
-                                            GRsCmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@bcode", System.Data.OleDb.OleDbType.Char, 3))
                                             GRsCmd.Parameters("@bcode").Value = StbRs.Rows(i).Item(0)
                                             GCntRs = CInt(GRsCmd.ExecuteScalar)
                                             If GCntRs = 0 Then Combo1.Items.Add(StbRs.Rows(i).Item(1))
@@ -338,9 +338,9 @@ Friend Class Frm_TreeKou
                                 GRs2Cmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@bcode", System.Data.OleDb.OleDbType.Char, 3))
                                 GRs2Cmd.Parameters("@bcode").Value = stbCode
                                 skbCode = SkbCode_Kensaku(pathstr(2))   '選択データ
+                                GRs2Cmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@kcode", System.Data.OleDb.OleDbType.Char, 3))
                                 For i = 0 To SkbRs.Rows.Count - 1
                                     If SkbRs.Rows(i).Item(0) <> skbCode Then
-                                        GRs2Cmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@kcode", System.Data.OleDb.OleDbType.Char, 3))
                                         GRs2Cmd.Parameters("@kcode").Value = SkbRs.Rows(i).Item(0)
                                         GCntRs = CInt(GRs2Cmd.ExecuteScalar)
                                         If GCntRs = 0 Then Combo1.Items.Add(SkbRs.Rows(i).Item(1))
