@@ -262,7 +262,10 @@ Public Class HistorySearchTests
             End Sub)
     End Sub
 
-    ''' <summary>Job 4: 検索 filters the list by 種別, by 設備 詳細, and by a date range on 日付1 or 日付2.</summary>
+    ''' <summary>
+    ''' Job 4: 検索 filters the list by 種別, by 設備 詳細, and by a date range on 日付1 or 日付2; a start
+    ''' date alone keeps every entry from that date on.
+    ''' </summary>
     <Fact>
     Public Sub RirekiSearchFiltersTheList()
         Dim file As String = MakeLedger()
@@ -301,6 +304,11 @@ Public Class HistorySearchTests
                 f.SearchB.PerformClick()
                 Assert.Equal("001", Codes(f.MSHFlexGrid1, 1))
                 Assert.Equal("( 1 件 )", f.lblGrid.Text)
+
+                f.SearchButton.PerformClick()
+                f.DTPicker2.Checked = False
+                f.SearchB.PerformClick()
+                Assert.Equal("001,002", Codes(f.MSHFlexGrid1, 1))
             End Sub)
     End Sub
 

@@ -377,6 +377,7 @@ Public Class ItemTests
                 Assert.Equal("ポンプ", f.Combo2.Text)
                 Assert.Equal(1, f.MSHFlexGrid2.Rows)
                 Assert.Equal(1, f.MSHFlexGrid3.Rows)
+                Assert.Equal("( 0 件 )|( 0 件 )", f.lblGrid2.Text & "|" & f.lblGrid3.Text)
             End Sub)
     End Sub
 

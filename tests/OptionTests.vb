@@ -6,7 +6,8 @@ Public Class OptionTests
 
     ''' <summary>
     ''' オプション loads the names from FELset.ini; 保存 writes them back, the 履歴 button's tip follows
-    ''' and the next start reads the new names.
+    ''' and the next start reads the new names. A typed character outside Shift-JIS stays as typed,
+    ''' and a description cleared and saved stays cleared.
     ''' </summary>
     <Fact>
     Public Sub OptionsSaveTheNamesForTheNextStart()
@@ -17,6 +18,7 @@ Public Class OptionTests
                 Sub()
                     Dim m As FELedger.MDIFEL = StartClosed(file)
                     Dim loaded As String = Nothing
+                    Dim typed As New KeyPressEventArgs("é"c)
                     Ui.OnDialog =
                         Function(f As Form) As Boolean
                             Dim o As FELedger.Frm_Option = TryCast(f, FELedger.Frm_Option)
@@ -24,6 +26,7 @@ Public Class OptionTests
                             Ui.OnDialog = Nothing
                             loaded = o.Step1Name.Text & o.Step2Name.Text & o.Step3Name.Text & o.RirekiName.Text
                             o.Step1Name.Text = "工場"
+                            o.Step1Name.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(o.Step1Name, {typed})
                             o.RirekiName.Text = "保守"
                             o.Step2Info.Text = "建屋の設備"
                             o.BeginInvoke(New MethodInvoker(Sub()
@@ -34,15 +37,33 @@ Public Class OptionTests
                         End Function
                     m.ToolStripButton13.PerformClick()
                     Assert.Equal("施設設備機器故障", loaded)
+                    Assert.Equal("é"c, typed.KeyChar)
                     Assert.Equal("初期情報の登録が完了しました。", Ui.LastShown())
                     Assert.Equal("保守履歴", m.ToolStripButton8.ToolTipText)
                     Dim text As String = IO.File.ReadAllText(Ini, Encoding.GetEncoding("Shift-JIS"))
                     Assert.Contains("step1=工場", text)
                     Assert.Contains("step2=建屋の設備", text)
                     m.Close()
-                    m = Ledger.Start(file)
+                    m = StartClosed(file)
                     Assert.Equal("工場", FELedger.basWinAPI.myStep1)
                     Assert.Equal("保守履歴", m.ToolStripButton8.ToolTipText)
+                    Assert.Equal("建屋の設備", FELedger.basWinAPI.myInfo2)
+                    Ui.OnDialog =
+                        Function(f As Form) As Boolean
+                            Dim o As FELedger.Frm_Option = TryCast(f, FELedger.Frm_Option)
+                            If o Is Nothing Then Return False
+                            Ui.OnDialog = Nothing
+                            o.Step2Info.Text = ""
+                            o.BeginInvoke(New MethodInvoker(Sub()
+                                                                o.Button2.PerformClick()
+                                                                o.Button1.PerformClick()
+                                                            End Sub))
+                            Return True
+                        End Function
+                    m.ToolStripButton13.PerformClick()
+                    m.Close()
+                    m = Ledger.Start(file)
+                    Assert.Equal("", FELedger.basWinAPI.myInfo2 & "")
                 End Sub)
         Finally
             IO.File.WriteAllBytes(Ini, kept)
