@@ -133,7 +133,7 @@ Public Class HistorySearchTests
     ' ---- Frm_Rireki ----
 
     ''' <summary>
-    ''' Job 1: toolbar 8 opens the history named from the INI; the list holds the entries, the first
+    ''' Toolbar 8 opens the history named from the INI; the list holds the entries, the first
     ''' in the card with its memo; click, double-click and the arrow keys show other entries; the
     ''' 設備 buttons step through the 施設's 設備.
     ''' </summary>
@@ -170,7 +170,7 @@ Public Class HistorySearchTests
     End Sub
 
     ''' <summary>
-    ''' Job 2: ｸﾘｱ gives the lowest unused code, 追加 saves the entry with its 機器, times and memo
+    ''' ｸﾘｱ gives the lowest unused code, 追加 saves the entry with its 機器, times and memo
     ''' (Shift-JIS file beside the ledger); 変更 of an entry moved to another 設備 leaves one row of
     ''' its code; 削除 (Delete key) removes an entry after confirmation.
     ''' </summary>
@@ -222,7 +222,7 @@ Public Class HistorySearchTests
     End Sub
 
     ''' <summary>
-    ''' Job 3: an attachment picked for a row previews a picture (or the file icon), goes into the
+    ''' An attachment picked for a row previews a picture (or the file icon), goes into the
     ''' row's link and is saved with the entry; 削除 of an attachment empties its link.
     ''' </summary>
     <Fact>
@@ -263,7 +263,7 @@ Public Class HistorySearchTests
     End Sub
 
     ''' <summary>
-    ''' Job 4: 検索 filters the list by 種別, by 設備 詳細, and by a date range on 日付1 or 日付2; a start
+    ''' 検索 filters the list by 種別, by 設備 詳細, and by a date range on 日付1 or 日付2; a start
     ''' date alone keeps every entry from that date on.
     ''' </summary>
     <Fact>
@@ -313,7 +313,7 @@ Public Class HistorySearchTests
     End Sub
 
     ''' <summary>
-    ''' Job 5: a header double-click sorts the list; プレビュー shows it; 印刷 then prints it with each
+    ''' A header double-click sorts the list; プレビュー shows it; 印刷 then prints it with each
     ''' entry's 設備 name, the last entry carried to a second page when the margins leave room for
     ''' two; プレビュー shows it again.
     ''' (ページの設定 hung here when run after SearchSortsPrintsAndOpensAHit in one process: left out.)
