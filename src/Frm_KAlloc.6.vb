@@ -141,9 +141,8 @@ Partial Friend Class Frm_KAlloc
             GoTo DelEnd
         End Try
 
-        ' Grid 3 shows three data rows (see ScrollCheck3), so a header plus up to three rows needs
-        ' no scrollbar. For example, Rows = 4 already has one row too many and gets a vertical
-        ' bar.
+        ' As where grid 3 is filled, Rows counts the header, and from Rows = 4 on the grid gets a
+        ' vertical bar.
         If MSHFlexGrid3.Rows < 4 Then
             MSHFlexGrid3.ScrollBars = MSHierarchicalFlexGridLib.ScrollBarsSettings.flexScrollBarNone
         Else
