@@ -202,12 +202,7 @@ Partial Friend Class Frm_Setubi
 
             ' The edit marks go back to "0" only after every marked row of both grids has been
             ' saved, so a save that fails keeps all of them.
-            For gyo1 = 1 To MSHFlexGrid1.Rows - 1
-                If MSHFlexGrid1.get_TextMatrix(gyo1, 8) = "1" Then MSHFlexGrid1.set_TextMatrix(gyo1, 8, "0")
-            Next
-            For gyo2 = 1 To MSHFlexGrid2.Rows - 1
-                If MSHFlexGrid2.get_TextMatrix(gyo2, 8) = "1" Then MSHFlexGrid2.set_TextMatrix(gyo2, 8, "0")
-            Next
+            EditMarks_Clear()
 
             ' Reached only when every marked row of both grids has been saved. The Mid statement
             ' overwrites the sixth character of intSaveInfo in place, so the string must be at
@@ -412,12 +407,7 @@ Partial Friend Class Frm_Setubi
                 Next
             End If
 
-            For gyo1 = 1 To MSHFlexGrid1.Rows - 1
-                If MSHFlexGrid1.get_TextMatrix(gyo1, 8) = "1" Then MSHFlexGrid1.set_TextMatrix(gyo1, 8, "0")
-            Next
-            For gyo2 = 1 To MSHFlexGrid2.Rows - 1
-                If MSHFlexGrid2.get_TextMatrix(gyo2, 8) = "1" Then MSHFlexGrid2.set_TextMatrix(gyo2, 8, "0")
-            Next
+            EditMarks_Clear()
 
             Mid(intSaveInfo, 6, 1) = "1"                                                '保存完了フラグセット
 
@@ -444,5 +434,18 @@ Partial Friend Class Frm_Setubi
         Return errFlg                                                               'エラーフラグを返す
 
     End Function
+
+    ''' <summary>
+    ''' Puts the edit mark (column 8) of every marked row of both grids back to "0".
+    ''' </summary>
+    Private Sub EditMarks_Clear()
+        Dim gyo As Integer
+        For gyo = 1 To MSHFlexGrid1.Rows - 1
+            If MSHFlexGrid1.get_TextMatrix(gyo, 8) = "1" Then MSHFlexGrid1.set_TextMatrix(gyo, 8, "0")
+        Next
+        For gyo = 1 To MSHFlexGrid2.Rows - 1
+            If MSHFlexGrid2.get_TextMatrix(gyo, 8) = "1" Then MSHFlexGrid2.set_TextMatrix(gyo, 8, "0")
+        Next
+    End Sub
 
 End Class
