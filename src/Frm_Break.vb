@@ -440,8 +440,8 @@ Friend Class Frm_Break
         Dim Msg As String
 
         MSHFlexGrid1.Enabled = False
-        ' Buttons are disabled while the prompt is open. After Yes they stay off, which clears the
-        ' unsaved-changes flag.
+        ' Buttons are disabled while the prompt is open. After a Yes that saves they stay off, which
+        ' clears the unsaved-changes flag; a failed save turns them on again.
         SaveButton.Enabled = False
         CancellButton.Enabled = False
 
@@ -449,7 +449,10 @@ Friend Class Frm_Break
         Select Case MessageBox.Show(Msg, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             Case System.Windows.Forms.DialogResult.Yes
 
-                Hozon()
+                If Hozon() = False Then
+                    SaveButton.Enabled = True
+                    CancellButton.Enabled = True
+                End If
 
                 '最後の入力コントロールにフォーカスを当てる
                 Text1.Focus()
@@ -596,7 +599,7 @@ Friend Class Frm_Break
         ' Scrolls so the row sits at the bottom of the ten visible rows. KK = 25 gives TopRow 16,
         ' showing rows 16 to 25.
         If KK < MSHFlexGrid1.TopRow Or KK > (MSHFlexGrid1.TopRow + 9) Then
-            If KK > 1 Then
+            If KK > 9 Then
                 MSHFlexGrid1.TopRow = KK - 9
             Else
                 MSHFlexGrid1.TopRow = KK
@@ -793,7 +796,7 @@ Friend Class Frm_Break
     End Function
     ''' <summary>
     ''' This checks only saved history in 履歴データ for the selected code. If the query fails, the error
-    ''' is shown and the result stays True.
+    ''' is shown and the result is False.
     ''' </summary>
     Public Function Del_Check() As Boolean
         Dim Count As Integer
@@ -817,6 +820,7 @@ Friend Class Frm_Break
 
             MsgStr = "データの削除に失敗しました。(E855)" & vbCrLf & ex.Message
             MessageBox.Show(MsgStr, "削除ｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Del_Check = False
         End Try
 
     End Function

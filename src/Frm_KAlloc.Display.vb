@@ -520,14 +520,14 @@ Partial Friend Class Frm_KAlloc
 	' |☆|	【 [Save] 画面→データ：処理	】
 	Private Sub SaveButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SaveButton.Click
 		' Both buttons are disabled before the prompt, so a second click or shortcut cannot start
-		' another save while the dialog is open. Answering No re-enables them.
+		' another save while the dialog is open. Answering No, or a failed save, re-enables them.
 		SaveButton.Enabled = False : CancellButton.Enabled = False
 		' ----------------------------------------
 		If MessageBox.Show("データを保存します。よろしいですか？", "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = vbYes Then
 			If Option1.Checked = True Then '  <- 設備:0  設置場所:1
-				HozonS()
+				If HozonS() = False Then SaveButton.Enabled = True : CancellButton.Enabled = True
 			Else
-				HozonK()
+				If HozonK() = False Then SaveButton.Enabled = True : CancellButton.Enabled = True
 			End If
 		Else '-> いいえ
 			SaveButton.Enabled = True : CancellButton.Enabled = True

@@ -737,7 +737,7 @@ Partial Friend Class Frm_KFormat
 
         If MessageBox.Show("データを保存します。よろしいですか？", "確認", MessageBoxButtons.YesNo, _
                         MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-            Call Hozon()
+            If Hozon() = False Then SaveButton.Enabled = True : CancellButton.Enabled = True
             Text1.Focus()
         Else
             SaveButton.Enabled = True
@@ -880,7 +880,7 @@ Partial Friend Class Frm_KFormat
             ' A row outside the visible window is brought onto the bottom line with TopRow = Cd1 -
             ' 23; e.g. row 40 gives TopRow 17.
             If Cd1 < .TopRow Or Cd1 > .TopRow + 23 Then
-                If Cd1 > 1 Then
+                If Cd1 > 23 Then
                     .TopRow = Cd1 - 23
                     cd2 = Cd1 - 23
                     If .TopRow <> cd2 Then .TopRow = cd2
@@ -1148,7 +1148,7 @@ Partial Friend Class Frm_KFormat
 
         ' Returns False when the selected row's code appears in either assignment table; such an
         ' item can neither be deleted nor change its data type. A query error shows E406, and the
-        ' result stays True.
+        ' result is False.
         Dim od As OleDb.OleDbCommand = oConn.CreateCommand()
         Try
             od.CommandText = "SELECT COUNT(*) FROM 設備項目割当 WHERE 項目コード = @keycode"
@@ -1176,6 +1176,7 @@ Partial Friend Class Frm_KFormat
             Dim str As String = "データの削除に失敗しました。(E406)" & vbCrLf & _
                                 exc.Message
             MessageBox.Show(str, "削除ｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Del_Check = False
         End Try
 
         od.Dispose()

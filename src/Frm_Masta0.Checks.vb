@@ -385,7 +385,7 @@ Partial Friend Class Frm_Masta0
 
     ''' <summary>
     ''' Returns 0 when no record refers to the selected code. Otherwise it returns 1, 2 or 3 for
-    ''' tabs 0, 1 and 2. If the query throws, the error is shown and the result stays 0.
+    ''' tabs 0, 1 and 2. If the query throws, the error is shown and the result is -1.
     ''' </summary>
     Private Function Del_Check() As Integer
         Del_Check = 0
@@ -411,6 +411,7 @@ Partial Friend Class Frm_Masta0
                 Catch ex As Exception
                     Dim str_Message As String = "内部処理ｴﾗｰが発生しました。(E204)" & vbCrLf & ex.Message
                     MessageBox.Show(str_Message, "削除ｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Del_Check = -1
                 End Try
             Case 1                                                                      '設備大分類
                 '****** 設備小分類から検索 ******
@@ -425,6 +426,7 @@ Partial Friend Class Frm_Masta0
                 Catch ex As Exception
                     Dim str_Message As String = "内部処理ｴﾗｰが発生しました。(E205)" & vbCrLf & ex.Message
                     MessageBox.Show(str_Message, "削除ｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Del_Check = -1
                 End Try
             Case 2                                                                      '機器大分類
                 '****** 機器小分類から検索 ******
@@ -439,6 +441,7 @@ Partial Friend Class Frm_Masta0
                 Catch ex As System.Exception
                     Dim str_Message As String = "内部処理ｴﾗｰが発生しました。(E206)" & vbCrLf & ex.Message
                     MessageBox.Show(str_Message, "削除ｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Del_Check = -1
                 End Try
         End Select
         cmd_Count.Dispose()

@@ -413,7 +413,7 @@ Partial Friend Class Frm_Masta0
                     ' The view shows 19 data rows, from TopRow to TopRow + 18. A row outside it is
                     ' scrolled to the bottom line, e.g. X = 30 gives TopRow 12.
                     If X < .TopRow Or X > .TopRow + 18 Then
-                        If (X > 1) Then
+                        If (X > 18) Then
                             .TopRow = (X - 18)
                         Else
                             .TopRow = X
@@ -439,7 +439,7 @@ Partial Friend Class Frm_Masta0
                     Next X
 
                     If X < .TopRow Or X > .TopRow + 18 Then
-                        If (X > 1) Then
+                        If (X > 18) Then
                             .TopRow = (X - 18)
                         Else
                             .TopRow = X
@@ -462,7 +462,7 @@ Partial Friend Class Frm_Masta0
                     Next X
 
                     If X < .TopRow Or X > .TopRow + 18 Then
-                        If (X > 1) Then
+                        If (X > 18) Then
                             .TopRow = (X - 18)
                         Else
                             .TopRow = X

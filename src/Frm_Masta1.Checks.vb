@@ -388,7 +388,8 @@ Partial Friend Class Frm_Masta1
     ''' <summary>
     ''' Returns 0 when the code in column 1 of the current row is unused. Otherwise it returns 1
     ''' (set 0 code in the link table), 3 (set 0 code in history), 2 (set 1 code in the link table)
-    ''' or 4 (set 1 code in history). The link table is checked before history.
+    ''' or 4 (set 1 code in history). The link table is checked before history. A failed check
+    ''' shows E305 and returns -1.
     ''' </summary>
     Public Function Del_Check() As Integer
         '削除時チェック
@@ -444,13 +445,14 @@ Exit_Function:
         Catch ex As Exception
             Dim msg As String = "内部処理ｴﾗｰが発生しました。(E305)" & vbCrLf & ex.Message
             MessageBox.Show(msg, "削除ｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            retCount = -1
         End Try
         Return retCount
 
     End Function
     ''' <summary>
     ''' Same return codes as Del_Check, but checks the ledger data (設備データ for set 0, 機器データ
-    ''' for set 1) instead of the link table.
+    ''' for set 1) instead of the link table. A failed check shows E307 and returns -1.
     ''' </summary>
     Public Function Del_Check2() As Integer
         '削除時チェック
@@ -506,6 +508,7 @@ Exit_Function:
         Catch ex As Exception
             Dim msg As String = "内部処理ｴﾗｰが発生しました。(E307)" & vbCrLf & ex.Message
             MessageBox.Show(msg, "削除ｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            retCount = -1
         End Try
         Return retCount
     End Function

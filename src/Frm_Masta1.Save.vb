@@ -246,7 +246,8 @@ Partial Class Frm_Masta1
     ''' <summary>
     ''' Validates the edit frame and then applies it to the grid. Checks run in order, and each runs
     ''' only while cMsg is Nothing. A failing check must leave its message in cMsg; otherwise the
-    ''' later checks and the grid update still run.
+    ''' later checks and the grid update still run. A Del_Check2 that fails has shown its own
+    ''' error and ends the handler.
     ''' </summary>
     Private Sub UpButton_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpButton.Click
         Dim ct As Integer
@@ -313,6 +314,8 @@ Partial Class Frm_Masta1
                         cMsg = "コード[ " & MSHFlexGrid1.get_TextMatrix(MSHFlexGrid1.Row, 1) & " ]は履歴で使用しているため、変更できません。(E311)"
                     Case 4
                         cMsg = "コード[ " & MSHFlexGrid2.get_TextMatrix(MSHFlexGrid2.Row, 1) & " ]は履歴で使用しているため、変更できません。(E312)"
+                    Case Else
+                        Exit Sub
 
                 End Select
 

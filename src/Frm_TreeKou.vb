@@ -277,6 +277,7 @@ Friend Class Frm_TreeKou
                     ' first candidate is preselected.
                     If Combo1.Items.Count > 0 Then Combo1.Text = Combo1.Items.Item(0)
                 Case "Update"
+                    Combo1.Enabled = True : UpdateB.Enabled = True
                     Label5.Text = "変　更"
                     pathstr = Split(TreeView1.SelectedNode.FullPath, "\")
                     ' Level - 1 gives 0 for an equipment node and 1 for a device node. Site nodes
@@ -995,7 +996,7 @@ Friend Class Frm_TreeKou
     End Function
     ''' <summary>
     ''' True when ledger data exists for the site and equipment. On a query error the message is
-    ''' shown and the result stays False.
+    ''' shown and the result is True.
     ''' </summary>
     Function Del_Check1(ByVal delitem1 As String, ByVal delitem2 As String) As Boolean
         Dim GRsCmd As System.Data.OleDb.OleDbCommand
@@ -1014,11 +1015,12 @@ Friend Class Frm_TreeKou
         Catch ex As Exception
             Dim errmsg As String = "内部処理ｴﾗｰが発生しました。(E634)" + vbCrLf + ex.Message
             MessageBox.Show(errmsg, "削除ｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Del_Check1 = True
         End Try
     End Function
     ''' <summary>
     ''' True when ledger data exists for the site, equipment and device. On a query error the
-    ''' message is shown and the result stays False.
+    ''' message is shown and the result is True.
     ''' </summary>
     Function Del_Check2(ByVal delitem1 As String, ByVal delitem2 As String, ByVal delitem3 As String) As Boolean
         Dim GRsCmd As System.Data.OleDb.OleDbCommand
@@ -1039,11 +1041,12 @@ Friend Class Frm_TreeKou
         Catch ex As Exception
             Dim errmsg As String = "内部処理ｴﾗｰが発生しました。(E635)" + vbCrLf + ex.Message
             MessageBox.Show(errmsg, "削除ｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Del_Check2 = True
         End Try
     End Function
     ''' <summary>
     ''' treelevel 1 checks history by site and equipment, and 2 also by device. Any other value runs
-    ''' no query and returns False.
+    ''' no query and returns False; a query error shows E636 and returns True.
     ''' </summary>
     Function Del_Check3(ByVal delitem1 As String, ByVal delitem2 As String, ByVal delitem3 As String, ByVal treelevel As Integer) As Boolean
         Dim GRsCmd As System.Data.OleDb.OleDbCommand
@@ -1076,6 +1079,7 @@ Friend Class Frm_TreeKou
         Catch ex As Exception
             Dim errmsg As String = "内部処理ｴﾗｰが発生しました。(E636)" + vbCrLf + ex.Message
             MessageBox.Show(errmsg, "削除ｴﾗｰ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Del_Check3 = True
         End Try
     End Function
 

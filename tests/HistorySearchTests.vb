@@ -399,6 +399,11 @@ Public Class HistorySearchTests
                         b.AddButton.PerformClick()
                         b.Txt_name.Text = "調整"
                         b.UpdButton.PerformClick()
+                        ' A save that fails leaves the change pending, so ｷｬﾝｾﾙ still takes it back.
+                        Ledger.Query(file, "CREATE TRIGGER bad BEFORE INSERT ON 故障種別B BEGIN SELECT RAISE(ABORT, 'refused'); END")
+                        Ui.Answer(DialogResult.Yes)
+                        b.SaveButton.PerformClick()
+                        Assert.StartsWith("データの保存に失敗しました。(E852)", Ui.LastShown())
                         Ui.Answer(DialogResult.Yes)
                         b.CancellButton.PerformClick()
                         afterCancel = Codes(b.MSHFlexGrid1, 2)
@@ -437,6 +442,13 @@ Public Class HistorySearchTests
                         ClickCell(b.MSHFlexGrid1, 1, 2)
                         b.TSMenuItemDel.PerformClick()
                         msgs.Add(Ui.LastShown())
+                        ' A check that fails (the history table is gone) refuses the delete too.
+                        Ledger.Query(file, "ALTER TABLE 履歴データ RENAME TO 履歴")
+                        ClickCell(b.MSHFlexGrid1, 2, 2)
+                        b.TSMenuItemDel.PerformClick()
+                        msgs.Add(Ui.Shown(Ui.Shown.Count - 2))
+                        msgs.Add(Ui.LastShown())
+                        Ledger.Query(file, "ALTER TABLE 履歴 RENAME TO 履歴データ")
                         b.Close()
                     End Sub)
                 f.SyubetuBtn.PerformClick()
@@ -445,6 +457,8 @@ Public Class HistorySearchTests
                 Assert.Equal("故障種別を入力してください。(E856)", msgs(0))
                 Assert.Contains("(E854)", msgs(1))
                 Assert.Contains("(E857)", msgs(2))
+                Assert.Contains("(E855)", msgs(3))
+                Assert.Contains("(E857)", msgs(4))
                 Assert.Equal(2, Ledger.Query(file, "SELECT * FROM 故障種別").Rows.Count)
             End Sub)
     End Sub

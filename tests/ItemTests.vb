@@ -308,6 +308,11 @@ Public Class ItemTests
                 Assert.Equal("数値型", f.MSHFlexGrid1.get_TextMatrix(1, 5))
                 Key(f.Text1, Keys.Delete)
                 Assert.Equal("項目名[ 温度 ]は既に使われているため、削除できません。(E410)", Ui.LastShown())
+                ' A check that fails (the allocation table is gone) refuses the delete too.
+                Ledger.Query(file, "ALTER TABLE 設備項目割当 RENAME TO 割当")
+                Key(f.Text1, Keys.Delete)
+                Assert.StartsWith("データの削除に失敗しました。(E406)", Ui.Shown(Ui.Shown.Count - 2))
+                Assert.Contains("(E410)", Ui.LastShown())
                 Assert.Equal(4, f.MSHFlexGrid1.Rows)
             End Sub)
     End Sub
@@ -321,6 +326,12 @@ Public Class ItemTests
             Sub()
                 Dim f As FELedger.Frm_KFormat = OpenKFormat(Start(file))
                 AddItem(f, "名称", "左揃え", "テキスト型")
+                ' A save that fails leaves the edit pending, to be saved again.
+                Ledger.Query(file, "CREATE TRIGGER bad BEFORE INSERT ON 項目マスタB BEGIN SELECT RAISE(ABORT, 'refused'); END")
+                Ui.Answer(DialogResult.Yes)
+                f.SaveButton.PerformClick()
+                Assert.StartsWith("データの保存に失敗しました。(E402)", Ui.LastShown())
+                Ledger.Query(file, "DROP TRIGGER bad")
                 Ui.Answer(DialogResult.Yes)
                 f.SaveButton.PerformClick()
             End Sub)
@@ -445,6 +456,12 @@ Public Class ItemTests
                 Dim f As FELedger.Frm_KAlloc = OpenKAlloc(m)
                 Mouse(f.MSHFlexGrid3, 30, RowY(1))
                 f.TSMenuDel.PerformClick()
+                ' A save that fails leaves the edit pending, so ｷｬﾝｾﾙ still takes it back.
+                Ledger.Query(file, "CREATE TRIGGER bad BEFORE INSERT ON 設備項目割当B BEGIN SELECT RAISE(ABORT, 'refused'); END")
+                Ui.Answer(DialogResult.Yes)
+                f.SaveButton.PerformClick()
+                Assert.StartsWith("データの保存に失敗しました。(E505)", Ui.LastShown())
+                Ledger.Query(file, "DROP TRIGGER bad")
                 Ui.Answer(DialogResult.Yes)
                 f.CancellButton.PerformClick()
                 Assert.Equal({"外観"}, Cells(f.MSHFlexGrid3, 4))

@@ -403,6 +403,12 @@ Public Class MastersTests
                     Key(f.Text1, Keys.Delete)
                     Assert.Equal(expect(t), Ui.LastShown())
                 Next
+                ' A check that fails (the link table is gone) refuses the delete too.
+                Ledger.Query(file, "ALTER TABLE 設備機器連結 RENAME TO 連結")
+                f.SSTab1.SelectedIndex = 0
+                Click(f.MSHFlexGrid1, 2, 2)
+                Key(f.Text1, Keys.Delete)
+                Assert.StartsWith("内部処理ｴﾗｰが発生しました。(E204)", Ui.LastShown())
                 Assert.Equal({2, 2, 1}, grids.Select(Function(g) g.Rows - 1).ToArray())
             End Sub)
     End Sub
@@ -727,6 +733,12 @@ Public Class MastersTests
                     Key(f.Text1, Keys.Delete)
                     Assert.Equal(c.Item3, Ui.LastShown())
                 Next
+                ' A check that fails (the link table is gone) refuses the delete too.
+                Ledger.Query(file, "ALTER TABLE 設備機器連結 RENAME TO 連結")
+                f.SSTab1.SelectedIndex = 0
+                Click(f.MSHFlexGrid1, 2, 2)
+                Key(f.Text1, Keys.Delete)
+                Assert.StartsWith("内部処理ｴﾗｰが発生しました。(E305)", Ui.LastShown())
                 Assert.Equal({2, 2}, {f.MSHFlexGrid1.Rows - 1, f.MSHFlexGrid2.Rows - 1})
             End Sub)
     End Sub
@@ -760,6 +772,14 @@ Public Class MastersTests
                     f.UpButton.PerformClick()
                     Assert.False(f.UpdFrame.Visible)
                 Next
+                ' A check that fails (the ledger table is gone) refuses the change too.
+                Ledger.Query(file, "ALTER TABLE 設備データ RENAME TO 台帳")
+                f.SSTab1.SelectedIndex = 0
+                Click(f.MSHFlexGrid1, 2, 2, 2)
+                f.Combo10.SelectedIndex = 1 - f.Combo10.SelectedIndex
+                f.UpButton.PerformClick()
+                Assert.StartsWith("内部処理ｴﾗｰが発生しました。(E307)", Ui.LastShown())
+                Assert.True(f.UpdFrame.Visible)
                 Assert.Equal({"001 001", "003 001"}, Rows(f.MSHFlexGrid1, 1, 4))
                 Assert.Equal({"001 002", "002 002"}, Rows(f.MSHFlexGrid2, 1, 4))
             End Sub)
